@@ -111,7 +111,6 @@ Partial Public Class FuelReloaded3
     Property EcarPosition7 As Vector3 = New Vector3(21, 545, 30)
     Property EcarPosition8 As Vector3 = New Vector3(-808, 162, 30)
     Property MethanolPosition As Vector3 = New Vector3(831, -1028, 30)
-    Property VehicleSaveID As Integer = 0
     Property LowFuelFlag As Boolean = False
     Property LowFuelFlagSecondary As Boolean = False
     Property BlipLoaded As Boolean = False
@@ -124,31 +123,7 @@ Partial Public Class FuelReloaded3
     Property DriverHintEcar As Boolean = False
     Property DriverHintEcarHybrid As Boolean = False
     Property DriverHintMethanol As Boolean = False
-    Property PumpIndex As Integer = 1
     Property LoopIndex As Integer = 0
-    Property GaugeStep As Integer = 0
-    Property GaugeStepSecondary As Integer = 0
-    Property sum As Single = 0
-    Property FuelSum1 As Single = 0
-    Property FuelSum2 As Single = 0
-    Property FuelSum3 As Single = 0
-    Property FuelSum4 As Single = 0
-    Property FuelSum5 As Single = 0
-    Property FuelSum6 As Single = 0
-    Property FuelSum7 As Single = 0
-    Property FuelSum8 As Single = 0
-    Property FuelSum9 As Single = 0
-    Property FuelSum10 As Single = 0
-    Property FuelSum11 As Single = 0
-    Property FuelSum12 As Single = 0
-    Property FuelSum13 As Single = 0
-    Property FuelSum14 As Single = 0
-    Property FuelSum15 As Single = 0
-    Property FuelSum16 As Single = 0
-    Property FuelSum17 As Single = 0
-    Property FuelSum18 As Single = 0
-    Property FuelSum19 As Single = 0
-    Property FuelSum20 As Single = 0
     ''' <summary>
     ''' Read once, when the script object is constructed. Nothing here refreshes it as game time
     ''' passes.
@@ -392,7 +367,7 @@ Partial Public Class FuelReloaded3
     ''' is only stored or returned when the vehicle is in SavedVehicles and also equals one of
     ''' TrackedVehicle1 to TrackedVehicle20.
     ''' </summary>
-    Default Property FuelValue(Vehicle As Vehicle) As Single
+    Default Property Fuel(Vehicle As Vehicle) As Single
         'fuel tank values
         Get
             ' Checked first because calling Contains on Nothing throws a NullReferenceException.
@@ -613,10 +588,10 @@ Partial Public Class FuelReloaded3
         End Set
     End Property
     ''' <summary>
-    ''' Read-only view of FuelSum1 to FuelSum20 with the same lookup. Those fields can only change
-    ''' by direct assignment, and an untouched slot reads 0.
+    ''' View of FuelSum1 to FuelSum20 with the same lookup. Writes are rounded to whole numbers
+    ''' by CInt, and an untouched slot reads 0.
     ''' </summary>
-    ReadOnly Property Summary(Vehicle As Vehicle) As Single
+    Property Summary(Vehicle As Vehicle) As Single
         Get
             If SavedVehicles IsNot Nothing
                 If SavedVehicles.Contains(Vehicle) Then
@@ -670,5 +645,61 @@ Partial Public Class FuelReloaded3
                 Return 0.0F
             End If
         End Get
+        Set(value As Single)
+            ' With no list yet, the write is dropped instead of throwing.
+            If SavedVehicles IsNot Nothing Then
+                ' Membership alone is not enough. The vehicle also needs a slot from VehicleID, or
+                ' none of the branches below match and the write is lost without notice.
+                If SavedVehicles.Contains(Vehicle) Then
+                    ' Slots are tried from 1 upwards and the first match wins, so a vehicle
+                    ' sitting in two slots only ever updates the lower one.
+                    If Vehicle = TrackedVehicle1 Then
+                        ' CInt rounds to the nearest whole number with ties going to the even
+                        ' neighbour: 12.4 stores 12, 12.5 stores 12, 13.5 stores 14. Under VB's
+                        ' default overflow checking, a value outside the Integer range or NaN
+                        ' makes CInt throw OverflowException instead of storing anything.
+                        FuelSum1 = CInt(value)
+                    ElseIf Vehicle = TrackedVehicle2 Then
+                        FuelSum2 = CInt(value)
+                    ElseIf Vehicle = TrackedVehicle3 Then
+                        FuelSum3 = CInt(value)
+                    ElseIf Vehicle = TrackedVehicle4 Then
+                        FuelSum4 = CInt(value)
+                    ElseIf Vehicle = TrackedVehicle5 Then
+                        FuelSum5 = CInt(value)
+                    ElseIf Vehicle = TrackedVehicle6 Then
+                        FuelSum6 = CInt(value)
+                    ElseIf Vehicle = TrackedVehicle7 Then
+                        FuelSum7 = CInt(value)
+                    ElseIf Vehicle = TrackedVehicle8 Then
+                        FuelSum8 = CInt(value)
+                    ElseIf Vehicle = TrackedVehicle9 Then
+                        FuelSum9 = CInt(value)
+                    ElseIf Vehicle = TrackedVehicle10 Then
+                        FuelSum10 = CInt(value)
+                    ElseIf Vehicle = TrackedVehicle11 Then
+                        FuelSum11 = CInt(value)
+                    ElseIf Vehicle = TrackedVehicle12 Then
+                        FuelSum12 = CInt(value)
+                    ElseIf Vehicle = TrackedVehicle13 Then
+                        FuelSum13 = CInt(value)
+                    ElseIf Vehicle = TrackedVehicle14 Then
+                        FuelSum14 = CInt(value)
+                    ElseIf Vehicle = TrackedVehicle15 Then
+                        FuelSum15 = CInt(value)
+                    ElseIf Vehicle = TrackedVehicle16 Then
+                        FuelSum16 = CInt(value)
+                    ElseIf Vehicle = TrackedVehicle17 Then
+                        FuelSum17 = CInt(value)
+                    ElseIf Vehicle = TrackedVehicle18 Then
+                        FuelSum18 = CInt(value)
+                    ElseIf Vehicle = TrackedVehicle19 Then
+                        FuelSum19 = CInt(value)
+                    ElseIf Vehicle = TrackedVehicle20 Then
+                        FuelSum20 = CInt(value)
+                    End If
+                End If
+            End If
+        End Set
     End Property
 End Class

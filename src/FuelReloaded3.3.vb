@@ -10,69 +10,6 @@ Partial Public Class FuelReloaded3
     Inherits Script
 
     ''' <summary>
-    ''' Stores a vehicle's fuel total into its slot. There is no getter, so the stored total cannot
-    ''' be read back through this property.
-    ''' </summary>
-    Public WriteOnly Property Summary(Vehicle As Vehicle) As Single
-        Set(value As Single)
-            ' With no list yet, the write is dropped instead of throwing.
-            If SavedVehicles IsNot Nothing Then
-                ' Membership alone is not enough. The vehicle also needs a slot from VehicleID, or
-                ' none of the branches below match and the write is lost without notice.
-                If SavedVehicles.Contains(Vehicle) Then
-                    ' Slots are tried from 1 upwards and the first match wins, so a vehicle
-                    ' sitting in two slots only ever updates the lower one.
-                    If Vehicle = TrackedVehicle1 Then
-                        ' CInt rounds to the nearest whole number with ties going to the even
-                        ' neighbour: 12.4 stores 12, 12.5 stores 12, 13.5 stores 14. Under VB's
-                        ' default overflow checking, a value outside the Integer range or NaN
-                        ' makes CInt throw OverflowException instead of storing anything.
-                        FuelSum1 = CInt(value)
-                    ElseIf Vehicle = TrackedVehicle2 Then
-                        FuelSum2 = CInt(value)
-                    ElseIf Vehicle = TrackedVehicle3 Then
-                        FuelSum3 = CInt(value)
-                    ElseIf Vehicle = TrackedVehicle4 Then
-                        FuelSum4 = CInt(value)
-                    ElseIf Vehicle = TrackedVehicle5 Then
-                        FuelSum5 = CInt(value)
-                    ElseIf Vehicle = TrackedVehicle6 Then
-                        FuelSum6 = CInt(value)
-                    ElseIf Vehicle = TrackedVehicle7 Then
-                        FuelSum7 = CInt(value)
-                    ElseIf Vehicle = TrackedVehicle8 Then
-                        FuelSum8 = CInt(value)
-                    ElseIf Vehicle = TrackedVehicle9 Then
-                        FuelSum9 = CInt(value)
-                    ElseIf Vehicle = TrackedVehicle10 Then
-                        FuelSum10 = CInt(value)
-                    ElseIf Vehicle = TrackedVehicle11 Then
-                        FuelSum11 = CInt(value)
-                    ElseIf Vehicle = TrackedVehicle12 Then
-                        FuelSum12 = CInt(value)
-                    ElseIf Vehicle = TrackedVehicle13 Then
-                        FuelSum13 = CInt(value)
-                    ElseIf Vehicle = TrackedVehicle14 Then
-                        FuelSum14 = CInt(value)
-                    ElseIf Vehicle = TrackedVehicle15 Then
-                        FuelSum15 = CInt(value)
-                    ElseIf Vehicle = TrackedVehicle16 Then
-                        FuelSum16 = CInt(value)
-                    ElseIf Vehicle = TrackedVehicle17 Then
-                        FuelSum17 = CInt(value)
-                    ElseIf Vehicle = TrackedVehicle18 Then
-                        FuelSum18 = CInt(value)
-                    ElseIf Vehicle = TrackedVehicle19 Then
-                        FuelSum19 = CInt(value)
-                    ElseIf Vehicle = TrackedVehicle20 Then
-                        FuelSum20 = CInt(value)
-                    End If
-                End If
-            End If
-        End Set
-    End Property
-
-    ''' <summary>
     ''' Reads and writes a vehicle's electric charge total. An untracked or unslotted vehicle reads
     ''' 0, the same as a tracked vehicle with no charge, so 0 alone does not tell the caller which
     ''' case applied.

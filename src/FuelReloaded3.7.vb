@@ -19,259 +19,7 @@ Partial Public Class FuelReloaded3
 
             If game.player.ispressinghorn = True Then
 
-                ' Type 0 fails this test, and the press is ignored.
-                If VehicleType(Game.Player.Character.LastVehicle) Then
-
-                    ' Type 6 only recharges. A press starts charging when a charger hint is set,
-                    ' and a press while already charging stops it.
-                    If VehicleType(Game.Player.Character.LastVehicle) = 6 Then
-
-                        If Not Recharge(Game.Player.Character.LastVehicle) Then
-
-                            ' The hint flags decide the mode: the Ecar hint starts a fast charge
-                            ' and the hybrid hint a slow one. With neither set, the press is still
-                            ' consumed and nothing starts.
-                            If KeyDown = True Then
-
-                                If DriverHintEcar Then
-
-                                    Recharge(Game.Player.Character.LastVehicle) = True
-                                    FastCharge(Game.Player.Character.LastVehicle) = True
-                                    DriverHintEcar = False
-
-                                End If
-
-                                If DriverHintEcarHybrid Then
-
-                                    Recharge(Game.Player.Character.LastVehicle) = True
-                                    ' FastCharge is reset on the slow path so an earlier fast
-                                    ' charge on the same vehicle does not carry over.
-                                    FastCharge(Game.Player.Character.LastVehicle) = False
-                                    DriverHintEcarHybrid = False
-                                    ' Only slow charging stores the in-game start hour in dhour;
-                                    ' the fast path leaves it untouched.
-                                    dhour = World.CurrentDayTime.Hours
-
-                                End If
-
-                                ' KeyDown is cleared here so the stop step below cannot undo a
-                                ' charge started by the same press.
-                                KeyDown = False
-
-                            End If
-
-                        End If
-
-                        ' Stopping needs the player inside the vehicle, while starting only looks
-                        ' at the last vehicle.
-                        If Game.Player.Character.IsInVehicle(Game.Player.Character.LastVehicle) Then
-
-                            If Recharge(Game.Player.Character.LastVehicle) Then
-
-                                If KeyDown = True Then
-
-                                    ' FastCharge keeps its last value when charging stops.
-                                    Recharge(Game.Player.Character.LastVehicle) = False
-                                    KeyDown = False
-
-                                End If
-
-                            End If
-
-                        End If
-
-                    ElseIf VehicleType(Game.Player.Character.LastVehicle) = 7 Or VehicleType(Game.Player.Character.LastVehicle) = 8 Then
-
-                        ' Types 7 and 8 handle both fuel and charge. KeyDown is cleared only when
-                        ' a fuel hint matches, so a press with no fuel hint falls through to the
-                        ' charge steps below.
-                        If Not Disabled Then
-
-                            If KeyDown = True Then
-
-                                If DriverHintShown Then
-
-                                    Disabled = True
-                                    DriverHintShown = False
-                                    KeyDown = False
-
-                                End If
-
-                                If DriverHintBlipIn Then
-
-                                    Disabled = True
-                                    DriverHintBlipIn = False
-                                    KeyDown = False
-
-                                End If
-
-                                If DriverHintBlipOut Then
-
-                                    Disabled = True
-                                    DriverHintBlipOut = False
-                                    KeyDown = False
-
-                                End If
-
-                                If DriverHintPlane Then
-
-                                    Disabled = True
-                                    DriverHintPlane = False
-                                    KeyDown = False
-
-                                End If
-
-                                If DriverHintHeli Then
-
-                                    Disabled = True
-                                    DriverHintHeli = False
-                                    KeyDown = False
-
-                                End If
-
-                                If DriverHintMethanol Then
-
-                                    Disabled = True
-                                    DriverHintMethanol = False
-                                    KeyDown = False
-
-                                End If
-
-                            End If
-
-                        End If
-
-                        ' When Disabled was just set above, KeyDown is already False, so the same
-                        ' press cannot re-enable it.
-                        If Disabled = True Then
-
-                            If KeyDown = True Then
-
-                                Disabled = False
-                                KeyDown = False
-
-                            End If
-
-                        End If
-
-                        ' This is reached with KeyDown still set only when no fuel hint matched
-                        ' and Disabled was not re-enabled.
-                        If Not Recharge(Game.Player.Character.LastVehicle) Then
-
-                            If KeyDown = True Then
-
-                                If DriverHintEcar Then
-
-                                    Recharge(Game.Player.Character.LastVehicle) = True
-                                    FastCharge(Game.Player.Character.LastVehicle) = True
-                                    DriverHintEcar = False
-
-                                End If
-
-                                If DriverHintEcarHybrid Then
-
-                                    Recharge(Game.Player.Character.LastVehicle) = True
-                                    FastCharge(Game.Player.Character.LastVehicle) = False
-                                    DriverHintEcarHybrid = False
-                                    dhour = World.CurrentDayTime.Hours
-
-                                End If
-
-                                KeyDown = False
-
-                            End If
-
-                        End If
-
-                        If Game.Player.Character.IsInVehicle(Game.Player.Character.LastVehicle) Then
-
-                            If Recharge(Game.Player.Character.LastVehicle) Then
-
-                                If KeyDown = True Then
-
-                                    Recharge(Game.Player.Character.LastVehicle) = False
-                                    KeyDown = False
-
-                                End If
-
-                            End If
-
-                        End If
-
-                    Else
-
-                        ' For other types, any fuel hint showing on a press sets Disabled. KeyDown
-                        ' is cleared after this block whether or not a hint matched, so the
-                        ' re-enable step below cannot act on the same press.
-                        If Not Disabled Then
-
-                            If KeyDown = True Then
-
-                                If DriverHintShown Then
-
-                                    Disabled = True
-                                    DriverHintShown = False
-
-                                End If
-
-                                If DriverHintBlipIn Then
-
-                                    Disabled = True
-                                    DriverHintBlipIn = False
-
-                                End If
-
-                                If DriverHintBlipOut Then
-
-                                    Disabled = True
-                                    DriverHintBlipOut = False
-
-                                End If
-
-                                If DriverHintPlane Then
-
-                                    Disabled = True
-                                    DriverHintPlane = False
-
-                                End If
-
-                                If DriverHintHeli Then
-
-                                    Disabled = True
-                                    DriverHintHeli = False
-
-                                End If
-
-                                If DriverHintMethanol Then
-
-                                    Disabled = True
-                                    DriverHintMethanol = False
-
-                                End If
-
-                                KeyDown = False
-
-                            End If
-
-                        End If
-
-                        If Disabled = True Then
-
-                            If KeyDown = True Then
-
-                                Disabled = False
-                                ' Only this branch restarts the engine on re-enable; the type 7
-                                ' and 8 branch leaves the engine as it is.
-                                Game.Player.Character.LastVehicle.EngineRunning = True
-                                KeyDown = False
-
-                            End If
-
-                        End If
-
-                    End If
-
-                End If
+                PressToRefuel()
 
             End If
 
@@ -470,6 +218,13 @@ Partial Public Class FuelReloaded3
 
                                 End If
 
+                                If DriverHintHeli Then
+
+                                    Disabled = True
+                                    DriverHintHeli = False
+
+                                End If
+
                                 If DriverHintMethanol Then
 
                                     Disabled = True
@@ -494,6 +249,268 @@ Partial Public Class FuelReloaded3
                             End If
 
                         End If
+
+                    End If
+
+                End If
+
+            End If
+
+        End If
+
+    End Sub
+
+    ''' <summary>
+    ''' One press of the horn or of the custom refuel key: starts or stops a refuel or a charge of the
+    ''' player's last vehicle, by its type and the hints shown.
+    ''' </summary>
+    Sub PressToRefuel()
+
+        ' Type 0 fails this test, and the press is ignored.
+        If VehicleType(Game.Player.Character.LastVehicle) Then
+
+            ' Type 6 only recharges. A press starts charging when a charger hint is set,
+            ' and a press while already charging stops it.
+            If VehicleType(Game.Player.Character.LastVehicle) = 6 Then
+
+                If Not Recharge(Game.Player.Character.LastVehicle) Then
+
+                    ' The hint flags decide the mode: the Ecar hint starts a fast charge
+                    ' and the hybrid hint a slow one. With neither set, the press is still
+                    ' consumed and nothing starts.
+                    If KeyDown = True Then
+
+                        If DriverHintEcar Then
+
+                            Recharge(Game.Player.Character.LastVehicle) = True
+                            FastCharge(Game.Player.Character.LastVehicle) = True
+                            DriverHintEcar = False
+
+                        End If
+
+                        If DriverHintEcarHybrid Then
+
+                            Recharge(Game.Player.Character.LastVehicle) = True
+                            ' FastCharge is reset on the slow path so an earlier fast
+                            ' charge on the same vehicle does not carry over.
+                            FastCharge(Game.Player.Character.LastVehicle) = False
+                            DriverHintEcarHybrid = False
+                            ' Only slow charging stores the in-game start hour in dhour;
+                            ' the fast path leaves it untouched.
+                            dhour = World.CurrentDayTime.Hours
+
+                        End If
+
+                        ' KeyDown is cleared here so the stop step below cannot undo a
+                        ' charge started by the same press.
+                        KeyDown = False
+
+                    End If
+
+                End If
+
+                ' Stopping needs the player inside the vehicle, while starting only looks
+                ' at the last vehicle.
+                If Game.Player.Character.IsInVehicle(Game.Player.Character.LastVehicle) Then
+
+                    If Recharge(Game.Player.Character.LastVehicle) Then
+
+                        If KeyDown = True Then
+
+                            ' FastCharge keeps its last value when charging stops.
+                            Recharge(Game.Player.Character.LastVehicle) = False
+                            KeyDown = False
+
+                        End If
+
+                    End If
+
+                End If
+
+            ElseIf VehicleType(Game.Player.Character.LastVehicle) = 7 Or VehicleType(Game.Player.Character.LastVehicle) = 8 Then
+
+                ' Types 7 and 8 handle both fuel and charge. KeyDown is cleared only when
+                ' a fuel hint matches, so a press with no fuel hint falls through to the
+                ' charge steps below.
+                If Not Disabled Then
+
+                    If KeyDown = True Then
+
+                        If DriverHintShown Then
+
+                            Disabled = True
+                            DriverHintShown = False
+                            KeyDown = False
+
+                        End If
+
+                        If DriverHintBlipIn Then
+
+                            Disabled = True
+                            DriverHintBlipIn = False
+                            KeyDown = False
+
+                        End If
+
+                        If DriverHintBlipOut Then
+
+                            Disabled = True
+                            DriverHintBlipOut = False
+                            KeyDown = False
+
+                        End If
+
+                        If DriverHintPlane Then
+
+                            Disabled = True
+                            DriverHintPlane = False
+                            KeyDown = False
+
+                        End If
+
+                        If DriverHintHeli Then
+
+                            Disabled = True
+                            DriverHintHeli = False
+                            KeyDown = False
+
+                        End If
+
+                        If DriverHintMethanol Then
+
+                            Disabled = True
+                            DriverHintMethanol = False
+                            KeyDown = False
+
+                        End If
+
+                    End If
+
+                End If
+
+                ' When Disabled was just set above, KeyDown is already False, so the same
+                ' press cannot re-enable it.
+                If Disabled = True Then
+
+                    If KeyDown = True Then
+
+                        Disabled = False
+                        KeyDown = False
+
+                    End If
+
+                End If
+
+                ' This is reached with KeyDown still set only when no fuel hint matched
+                ' and Disabled was not re-enabled.
+                If Not Recharge(Game.Player.Character.LastVehicle) Then
+
+                    If KeyDown = True Then
+
+                        If DriverHintEcar Then
+
+                            Recharge(Game.Player.Character.LastVehicle) = True
+                            FastCharge(Game.Player.Character.LastVehicle) = True
+                            DriverHintEcar = False
+
+                        End If
+
+                        If DriverHintEcarHybrid Then
+
+                            Recharge(Game.Player.Character.LastVehicle) = True
+                            FastCharge(Game.Player.Character.LastVehicle) = False
+                            DriverHintEcarHybrid = False
+                            dhour = World.CurrentDayTime.Hours
+
+                        End If
+
+                        KeyDown = False
+
+                    End If
+
+                End If
+
+                If Game.Player.Character.IsInVehicle(Game.Player.Character.LastVehicle) Then
+
+                    If Recharge(Game.Player.Character.LastVehicle) Then
+
+                        If KeyDown = True Then
+
+                            Recharge(Game.Player.Character.LastVehicle) = False
+                            KeyDown = False
+
+                        End If
+
+                    End If
+
+                End If
+
+            Else
+
+                ' For other types, any fuel hint showing on a press sets Disabled. KeyDown
+                ' is cleared after this block whether or not a hint matched, so the
+                ' re-enable step below cannot act on the same press.
+                If Not Disabled Then
+
+                    If KeyDown = True Then
+
+                        If DriverHintShown Then
+
+                            Disabled = True
+                            DriverHintShown = False
+
+                        End If
+
+                        If DriverHintBlipIn Then
+
+                            Disabled = True
+                            DriverHintBlipIn = False
+
+                        End If
+
+                        If DriverHintBlipOut Then
+
+                            Disabled = True
+                            DriverHintBlipOut = False
+
+                        End If
+
+                        If DriverHintPlane Then
+
+                            Disabled = True
+                            DriverHintPlane = False
+
+                        End If
+
+                        If DriverHintHeli Then
+
+                            Disabled = True
+                            DriverHintHeli = False
+
+                        End If
+
+                        If DriverHintMethanol Then
+
+                            Disabled = True
+                            DriverHintMethanol = False
+
+                        End If
+
+                        KeyDown = False
+
+                    End If
+
+                End If
+
+                If Disabled = True Then
+
+                    If KeyDown = True Then
+
+                        Disabled = False
+                        ' Only this branch restarts the engine on re-enable; the type 7
+                        ' and 8 branch leaves the engine as it is.
+                        Game.Player.Character.LastVehicle.EngineRunning = True
+                        KeyDown = False
 
                     End If
 

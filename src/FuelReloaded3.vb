@@ -11,7 +11,6 @@ Partial Public Class FuelReloaded3
     ''' every value held only in these fields returns to its default. Boolean fields like this one
     ''' start as False until set.
     ''' </summary>
-    Public settingsloaded As Boolean
 #Region "Settings"
     ''' <summary>
     ''' Gauge positions and sizes are Int32 whole numbers, so fractional settings are rounded on
@@ -39,7 +38,6 @@ Partial Public Class FuelReloaded3
     Public EnableToggleBlipsKey As Boolean
     Public ToggleBlipsKey As Keys
     Public LinkWithTank As Boolean
-    Public LowFuelHint As Boolean
     Public DisableSparkEffectAtLowFuel As Boolean
     ''' <summary>
     ''' Int16 holds -32768 to 32767. A configured value outside that range fails conversion with
@@ -321,58 +319,22 @@ Partial Public Class FuelReloaded3
     Public StationMethanol9y As Single
     Public StationMethanol10x As Single
     Public StationMethanol10y As Single
-    Public CoilDisplayX As Int32
-    Public CoilDisplayY As Int32
-    Public AutopilotKey As Keys
-    Public ToggleCoilDisplayKey As Keys
-    Public MetricUnits As Boolean
     ''' <summary>
     ''' These ratios and levels are whole numbers. A fractional value assigned here is rounded to
     ''' the nearest integer with ties to even, so 2.5 becomes 2 and 3.5 becomes 4.
     ''' </summary>
-    Public HybridFuelToBatteryRatio As Int32
-    Public HybridMildToFullAccelerationRatio As Int32
-    Public HybridPowerAssestModeBatteryLevel As Int32
-    Public EcarGainToSpendRatio As Int32
-    Public EcarElectricToMechanicBrakingRatio As Int32
 #End Region
     ''' <summary>
     ''' Starts False, like every unassigned Boolean here, until set explicitly.
     ''' </summary>
-    Public SavesLoaded As Boolean
-    Public MovedFirst As Boolean
     ''' <summary>
     ''' Five save slots, each with a model, a plate, a primary fuel and a secondary fuel field. All
     ''' of them are Strings starting as Nothing, so numeric values must be parsed before any
     ''' arithmetic.
     ''' </summary>
-    Public model1 As String
-    Public model2 As String
-    Public model3 As String
-    Public model4 As String
-    Public model5 As String
-    Public plate1 As String
-    Public plate2 As String
-    Public plate3 As String
-    Public plate4 As String
-    Public plate5 As String
     ''' <summary>
     ''' Stored as Strings like the slot fields below, and Nothing until assigned.
     ''' </summary>
-    Public fuel1 As String
-    Public fuel2 As String
-    Public fuel1c As String
-    Public fuel2c As String
-    Public fuelprimary1 As String
-    Public fuelprimary2 As String
-    Public fuelprimary3 As String
-    Public fuelprimary4 As String
-    Public fuelprimary5 As String
-    Public fuelsecondary1 As String
-    Public fuelsecondary2 As String
-    Public fuelsecondary3 As String
-    Public fuelsecondary4 As String
-    Public fuelsecondary5 As String
     ''' <summary>
     ''' Int16, so the highest id this can hold is 32767.
     ''' </summary>
@@ -390,33 +352,6 @@ Partial Public Class FuelReloaded3
     ''' Vector3 is a structure, so any position field never assigned reads as (0, 0, 0) rather than
     ''' Nothing. It cannot be told apart from a real point at the world origin.
     ''' </summary>
-    Public FuelGaugePosition As Vector3
-    Public FuelGaugePosition2 As Vector3
-    Public FuelGaugePosition3 As Vector3
-    Public FuelGaugePosition4 As Vector3
-    Public FuelGaugePosition5 As Vector3
-    Public FuelGaugePosition6 As Vector3
-    Public FuelGaugePosition7 As Vector3
-    Public FuelGaugePosition8 As Vector3
-    Public FuelGaugePosition9 As Vector3
-    Public FuelGaugePosition10 As Vector3
-    Public FuelGaugePosition11 As Vector3
-    Public FuelGaugePosition12 As Vector3
-    Public FuelGaugePosition13 As Vector3
-    Public FuelGaugePosition14 As Vector3
-    Public FuelGaugePosition15 As Vector3
-    Public FuelGaugePosition16 As Vector3
-    Public FuelGaugePosition17 As Vector3
-    Public FuelGaugePosition18 As Vector3
-    Public FuelGaugePosition19 As Vector3
-    Public FuelGaugePosition20 As Vector3
-    Public FuelGaugePosition21 As Vector3
-    Public FuelGaugePosition22 As Vector3
-    Public FuelGaugePosition23 As Vector3
-    Public FuelGaugePosition24 As Vector3
-    Public FuelGaugePosition25 As Vector3
-    Public FuelGaugePosition26 As Vector3
-    Public FuelGaugePosition27 As Vector3
     Public CoilGaugePosition As Vector3
     Public CoilGaugePosition2 As Vector3
     Public CoilGaugePosition3 As Vector3
@@ -447,14 +382,6 @@ Partial Public Class FuelReloaded3
     Public CoilGaugePosition28 As Vector3
     Public CoilGaugePosition29 As Vector3
     Public CoilGaugePosition30 As Vector3
-    Public HybridGaugePosition As Vector3
-    Public HybridGaugePosition2 As Vector3
-    Public HybridGaugePosition3 As Vector3
-    Public HybridGaugePosition4 As Vector3
-    Public HybridGaugePosition5 As Vector3
-    Public HybridGaugePosition6 As Vector3
-    Public HybridGaugePosition7 As Vector3
-    Public HybridGaugePosition8 As Vector3
     Public HybridCoilGaugePosition As Vector3
     Public HybridCoilGaugePosition2 As Vector3
     Public HybridCoilGaugePosition3 As Vector3
@@ -465,16 +392,6 @@ Partial Public Class FuelReloaded3
     Public HybridCoilGaugePosition8 As Vector3
     Public HybridCoilGaugePosition9 As Vector3
     Public HybridCoilGaugePosition10 As Vector3
-    Public PlanePosition As Vector3
-    Public PlanePosition2 As Vector3
-    Public PlanePosition3 As Vector3
-    Public PlanePosition4 As Vector3
-    Public PlanePosition5 As Vector3
-    Public PlanePosition6 As Vector3
-    Public PlanePosition7 As Vector3
-    Public PlanePosition8 As Vector3
-    Public PlanePosition9 As Vector3
-    Public PlanePosition10 As Vector3
     Public CoilPlanePosition As Vector3
     Public CoilPlanePosition2 As Vector3
     Public CoilPlanePosition3 As Vector3
@@ -485,11 +402,6 @@ Partial Public Class FuelReloaded3
     Public CoilPlanePosition8 As Vector3
     Public CoilPlanePosition9 As Vector3
     Public CoilPlanePosition10 As Vector3
-    Public BoatPosition As Vector3
-    Public BoatPosition2 As Vector3
-    Public BoatPosition3 As Vector3
-    Public BoatPosition4 As Vector3
-    Public BoatPosition5 As Vector3
     Public CoilBoatPosition As Vector3
     Public CoilBoatPosition2 As Vector3
     Public CoilBoatPosition3 As Vector3
@@ -500,14 +412,6 @@ Partial Public Class FuelReloaded3
     Public CoilBoatPosition8 As Vector3
     Public CoilBoatPosition9 As Vector3
     Public CoilBoatPosition10 As Vector3
-    Public EcarPosition As Vector3
-    Public EcarPosition2 As Vector3
-    Public EcarPosition3 As Vector3
-    Public EcarPosition4 As Vector3
-    Public EcarPosition5 As Vector3
-    Public EcarPosition6 As Vector3
-    Public EcarPosition7 As Vector3
-    Public EcarPosition8 As Vector3
     ''' <summary>
     ''' gsce has ten fields and gscef twenty-five, the same counts as the StationEcar and
     ''' StationEcarFast pairs.
@@ -547,7 +451,6 @@ Partial Public Class FuelReloaded3
     Public gscef23 As Vector3
     Public gscef24 As Vector3
     Public gscef25 As Vector3
-    Public MethanolPosition As Vector3
     Public CoilMethanolPosition As Vector3
     Public CoilMethanolPosition2 As Vector3
     Public CoilMethanolPosition3 As Vector3
@@ -624,29 +527,16 @@ Partial Public Class FuelReloaded3
     Public CoilBlip28 As Blip
     Public CoilBlip29 As Blip
     Public CoilBlip30 As Blip
-    Public LowFuelFlag As Boolean
-    Public LowFuelFlagSecondary As Boolean
     ''' <summary>
     ''' Dim at class level is Private, so these flags, counters and drawing objects are reachable
     ''' only inside this class. The Public fields can be changed by any code holding the instance.
     ''' </summary>
-    Dim BlipLoaded As Boolean
-    Dim EcarBlipToggle As Boolean
-    Public DriverHintShown As Boolean
-    Public DriverHintBlipIn As Boolean
-    Public DriverHintBlipOut As Boolean
-    Public DriverHintPlane As Boolean
-    Public DriverHintHeli As Boolean
-    Public DriverHintEcar As Boolean
-    Public DriverHintEcarHybrid As Boolean
-    Public DriverHintMethanol As Boolean
     ''' <summary>
     ''' VB integer arithmetic is overflow-checked by default. Stepping an Int16 such as PumpIndex,
     ''' GaugeStep or GaugeStepSecondary past 32767 throws OverflowException instead of wrapping to
     ''' -32768.
     ''' </summary>
-    Dim PumpIndex As Int16
-    Dim LoopIndex As Int32
+    Dim PumpIndex As Int16 = 1
     Dim GaugeStep As Int16
     Dim GaugeStepSecondary As Int16
     Dim sum As Int32
@@ -670,69 +560,6 @@ Partial Public Class FuelReloaded3
     Dim FuelSum18 As Int32
     Dim FuelSum19 As Int32
     Dim FuelSum20 As Int32
-    Dim dhour As Int32
-    Dim KeyDown As Boolean
-    Dim Disabled As Boolean
-    Dim RefuelFlag1 As Boolean
-    Dim RefuelFlag2 As Boolean
-    Dim RefuelFlag3 As Boolean
-    Dim RefuelFlag4 As Boolean
-    Dim RefuelFlag5 As Boolean
-    Dim RefuelFlag6 As Boolean
-    Dim RefuelFlag7 As Boolean
-    Dim RefuelFlag8 As Boolean
-    Dim RefuelFlag9 As Boolean
-    Dim RefuelFlag10 As Boolean
-    Dim RefuelFlag11 As Boolean
-    Dim RefuelFlag12 As Boolean
-    Dim RefuelFlag13 As Boolean
-    Dim RefuelFlag14 As Boolean
-    Dim RefuelFlag15 As Boolean
-    Dim RefuelFlag16 As Boolean
-    Dim RefuelFlag17 As Boolean
-    Dim RefuelFlag18 As Boolean
-    Dim RefuelFlag19 As Boolean
-    Dim RefuelFlag20 As Boolean
-    Dim MethanolRefuelFlag1 As Boolean
-    Dim MethanolRefuelFlag2 As Boolean
-    Dim MethanolRefuelFlag3 As Boolean
-    Dim MethanolRefuelFlag4 As Boolean
-    Dim MethanolRefuelFlag5 As Boolean
-    Dim MethanolRefuelFlag6 As Boolean
-    Dim MethanolRefuelFlag7 As Boolean
-    Dim MethanolRefuelFlag8 As Boolean
-    Dim MethanolRefuelFlag9 As Boolean
-    Dim MethanolRefuelFlag10 As Boolean
-    Dim MethanolRefuelFlag11 As Boolean
-    Dim MethanolRefuelFlag12 As Boolean
-    Dim MethanolRefuelFlag13 As Boolean
-    Dim MethanolRefuelFlag14 As Boolean
-    Dim MethanolRefuelFlag15 As Boolean
-    Dim MethanolRefuelFlag16 As Boolean
-    Dim MethanolRefuelFlag17 As Boolean
-    Dim MethanolRefuelFlag18 As Boolean
-    Dim MethanolRefuelFlag19 As Boolean
-    Dim MethanolRefuelFlag20 As Boolean
-    Dim FuelFlag1 As Boolean
-    Dim FuelFlag2 As Boolean
-    Dim FuelFlag3 As Boolean
-    Dim FuelFlag4 As Boolean
-    Dim FuelFlag5 As Boolean
-    Dim FuelFlag6 As Boolean
-    Dim FuelFlag7 As Boolean
-    Dim FuelFlag8 As Boolean
-    Dim FuelFlag9 As Boolean
-    Dim FuelFlag10 As Boolean
-    Dim FuelFlag11 As Boolean
-    Dim FuelFlag12 As Boolean
-    Dim FuelFlag13 As Boolean
-    Dim FuelFlag14 As Boolean
-    Dim FuelFlag15 As Boolean
-    Dim FuelFlag16 As Boolean
-    Dim FuelFlag17 As Boolean
-    Dim FuelFlag18 As Boolean
-    Dim FuelFlag19 As Boolean
-    Dim FuelFlag20 As Boolean
 
 #Region "Manager Vehicles"
     ''' <summary>
@@ -766,71 +593,9 @@ Partial Public Class FuelReloaded3
     ''' Single keeps about seven significant digits. A level reached by many small steps rarely
     ''' lands exactly on a round number such as 0 or its maximum.
     ''' </summary>
-    Public FuelValue1 As Single
-    Public FuelValue2 As Single
-    Public FuelValue3 As Single
-    Public FuelValue4 As Single
-    Public FuelValue5 As Single
-    Public FuelValue6 As Single
-    Public FuelValue7 As Single
-    Public FuelValue8 As Single
-    Public FuelValue9 As Single
-    Public FuelValue10 As Single
-    Public FuelValue11 As Single
-    Public FuelValue12 As Single
-    Public FuelValue13 As Single
-    Public FuelValue14 As Single
-    Public FuelValue15 As Single
-    Public FuelValue16 As Single
-    Public FuelValue17 As Single
-    Public FuelValue18 As Single
-    Public FuelValue19 As Single
-    Public FuelValue20 As Single
-    Public SavedFuelValue1 As Single
-    Public SavedFuelValue2 As Single
-    Public SavedFuelValue3 As Single
-    Public SavedFuelValue4 As Single
-    Public SavedFuelValue5 As Single
-    Public SavedFuelValue6 As Single
-    Public SavedFuelValue7 As Single
-    Public SavedFuelValue8 As Single
-    Public SavedFuelValue9 As Single
-    Public SavedFuelValue10 As Single
-    Public SavedFuelValue11 As Single
-    Public SavedFuelValue12 As Single
-    Public SavedFuelValue13 As Single
-    Public SavedFuelValue14 As Single
-    Public SavedFuelValue15 As Single
-    Public SavedFuelValue16 As Single
-    Public SavedFuelValue17 As Single
-    Public SavedFuelValue18 As Single
-    Public SavedFuelValue19 As Single
-    Public SavedFuelValue20 As Single
-    Public FuelLevelMax1 As Single
-    Public FuelLevelMax2 As Single
-    Public FuelLevelMax3 As Single
-    Public FuelLevelMax4 As Single
-    Public FuelLevelMax5 As Single
-    Public FuelLevelMax6 As Single
-    Public FuelLevelMax7 As Single
-    Public FuelLevelMax8 As Single
-    Public FuelLevelMax9 As Single
-    Public FuelLevelMax10 As Single
-    Public FuelLevelMax11 As Single
-    Public FuelLevelMax12 As Single
-    Public FuelLevelMax13 As Single
-    Public FuelLevelMax14 As Single
-    Public FuelLevelMax15 As Single
-    Public FuelLevelMax16 As Single
-    Public FuelLevelMax17 As Single
-    Public FuelLevelMax18 As Single
-    Public FuelLevelMax19 As Single
-    Public FuelLevelMax20 As Single
     ''' <summary>
     ''' Only one primary and one secondary charge value are held, not one per tracked vehicle slot.
     ''' </summary>
-    Public Charge As Single
-    Public ChargeSecondary As Single
     Dim sumf As Single
     Dim sume1 As Single
     Dim sume2 As Single
@@ -867,13 +632,7 @@ Partial Public Class FuelReloaded3
     ''' Color is a structure whose default is Color.Empty, with alpha 0. An unassigned colour is
     ''' therefore fully transparent.
     ''' </summary>
-    Dim color1 As Color
-    Dim color2 As Color
-    Dim color3 As Color
-    Dim color4 As Color
     Dim color5 As Color
-    Dim color6 As Color
-    Dim color7 As Color
     ''' <summary>
     ''' UIRectangle is a class, so these stay Nothing until constructed.
     ''' </summary>
@@ -889,7 +648,6 @@ Partial Public Class FuelReloaded3
     Public SavedVehicles As List(Of Vehicle)
     Public Blips As List(Of Blip)
     Public BlipsCustom As List(Of Blip)
-    Public SpawnedBlips As List(Of Blip)
     Public GasStations As List(Of Vector3)
     Public GasStationsECar As List(Of Vector3)
     Public GasStationsECarFast As List(Of Vector3)
@@ -911,17 +669,10 @@ Partial Public Class FuelReloaded3
     ''' </summary>
     Public CoilRect As UIRectangle
     Public CoilText As UIText
-    Public ShowInCarCoilDisplay As Boolean
-    Public ShowOnFootCoilDisplay As Boolean
-    Public AutopilotOn As Boolean
-    Public RemoteOn As Boolean
 #End Region
     ''' <summary>
     ''' DistanceLeftText is Nothing until constructed, and its position is held in whole-number
     ''' Int32 fields.
     ''' </summary>
     Public DistanceLeftText As UIText
-    Public DistanceLeftX As Int32
-    Public DistanceLeftY As Int32
-    Public DistanceLeftTextSize As Single
 End Class
