@@ -9,6 +9,11 @@ Partial Public Class FuelReloaded3
 
     Property ShowInCarCoilDisplay As Boolean = True
     Property ShowOnFootCoilDisplay As Boolean = False
+    ''' <summary>
+    ''' Fields of a ScriptHookVDotNet Script instance. A script reload creates a new instance, so
+    ''' every value held only in these fields returns to its default. Boolean fields like this one
+    ''' start as False until set.
+    ''' </summary>
     Property settingsloaded As Boolean = False
     Property LowFuelHint As Boolean = True
     Property CoilDisplayX As Integer = 0
@@ -21,11 +26,18 @@ Partial Public Class FuelReloaded3
     Property DistanceLeftY As Integer = 683
     Property DistanceLeftTextSize As Single = 0.34
     Property MetricUnits As Boolean = True
+    ''' <summary>
+    ''' These ratios and levels are whole numbers. A fractional value assigned here is rounded to
+    ''' the nearest integer with ties to even, so 2.5 becomes 2 and 3.5 becomes 4.
+    ''' </summary>
     Property HybridFuelToBatteryRatio As Integer = 20
     Property HybridMildToFullAccelerationRatio As Integer = 60
     Property HybridPowerAssestModeBatteryLevel As Integer = 10
     Property EcarGainToSpendRatio As Integer = 25
     Property EcarElectricToMechanicBrakingRatio As Integer = 70
+    ''' <summary>
+    ''' Starts False, like every unassigned Boolean here, until set explicitly.
+    ''' </summary>
     Property SavesLoaded As Boolean = False
     Property MovedFirst As Boolean = False
     Property model1 As String = ""

@@ -6,11 +6,6 @@ Imports System.Drawing
 Imports GTA.Native
 Partial Public Class FuelReloaded3
     Inherits Script
-    ''' <summary>
-    ''' Fields of a ScriptHookVDotNet Script instance. A script reload creates a new instance, so
-    ''' every value held only in these fields returns to its default. Boolean fields like this one
-    ''' start as False until set.
-    ''' </summary>
 #Region "Settings"
     ''' <summary>
     ''' Gauge positions and sizes are Int32 whole numbers, so fractional settings are rounded on
@@ -319,22 +314,7 @@ Partial Public Class FuelReloaded3
     Public StationMethanol9y As Single
     Public StationMethanol10x As Single
     Public StationMethanol10y As Single
-    ''' <summary>
-    ''' These ratios and levels are whole numbers. A fractional value assigned here is rounded to
-    ''' the nearest integer with ties to even, so 2.5 becomes 2 and 3.5 becomes 4.
-    ''' </summary>
 #End Region
-    ''' <summary>
-    ''' Starts False, like every unassigned Boolean here, until set explicitly.
-    ''' </summary>
-    ''' <summary>
-    ''' Five save slots, each with a model, a plate, a primary fuel and a secondary fuel field. All
-    ''' of them are Strings starting as Nothing, so numeric values must be parsed before any
-    ''' arithmetic.
-    ''' </summary>
-    ''' <summary>
-    ''' Stored as Strings like the slot fields below, and Nothing until assigned.
-    ''' </summary>
     ''' <summary>
     ''' Int16, so the highest id this can hold is 32767.
     ''' </summary>
@@ -527,10 +507,6 @@ Partial Public Class FuelReloaded3
     Public CoilBlip28 As Blip
     Public CoilBlip29 As Blip
     Public CoilBlip30 As Blip
-    ''' <summary>
-    ''' Dim at class level is Private, so these flags, counters and drawing objects are reachable
-    ''' only inside this class. The Public fields can be changed by any code holding the instance.
-    ''' </summary>
     ''' <summary>
     ''' VB integer arithmetic is overflow-checked by default. Stepping an Int16 such as PumpIndex,
     ''' GaugeStep or GaugeStepSecondary past 32767 throws OverflowException instead of wrapping to
