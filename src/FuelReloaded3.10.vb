@@ -339,7 +339,7 @@ Partial Public Class FuelReloaded3
             amount = 100 - Me(vehicle)
             ended = True
         End If
-        If RequiresMoney And sum + sumf + price * amount / 100 >= Game.Player.Money Then
+        If RequiresMoney And price > 0 And sum + sumf + price * amount / 100 >= Game.Player.Money Then
             amount = System.Math.Max(0, (Game.Player.Money - sum - sumf) * 100 / price)
             ended = True
         End If
@@ -465,6 +465,9 @@ Partial Public Class FuelReloaded3
     ''' The host's KeyDown event, reached through MyBase because the Boolean KeyDown shadows it.
     ''' </summary>
     Sub KeyPressed(sender As Object, e As KeyEventArgs) Handles MyBase.KeyDown
+        If settingsloaded And EnableToggleBlipsKey And e.KeyCode = ToggleBlipsKey Then
+            EcarBlipToggle = Not EcarBlipToggle
+        End If
         If settingsloaded And Entity.Exists(Game.Player.Character.LastVehicle) Then
             Dim v As Vehicle = Game.Player.Character.LastVehicle
             Dim coil As Boolean = v.Model = "raiden" Or v.Model = "taranis" Or v.Model = "cyclone" Or v.Model = CoilModel1 Or v.Model = CoilModel2 Or v.Model = CoilModel3
@@ -483,10 +486,6 @@ Partial Public Class FuelReloaded3
                         v.EngineRunning = True
                     End If
                 End If
-            End If
-
-            If EnableToggleBlipsKey And e.KeyCode = ToggleBlipsKey Then
-                EcarBlipToggle = Not EcarBlipToggle
             End If
 
             If e.KeyCode = ToggleCoilDisplayKey And coil And Game.Player.Character.IsInVehicle(v) Then

@@ -137,8 +137,8 @@ Partial Public Class FuelReloaded3
     Property DriverHintMethanol As Boolean = False
     Property LoopIndex As Integer = 0
     ''' <summary>
-    ''' Read once, when the script object is constructed. Nothing here refreshes it as game time
-    ''' passes.
+    ''' The in-game hour read when the script object is constructed and when a slow charge starts.
+    ''' Refuel charges by the hours passed since it and then moves it on.
     ''' </summary>
     Property dhour As Single = World.CurrentDayTime.Hours
     ''' <summary>

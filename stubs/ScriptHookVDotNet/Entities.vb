@@ -86,6 +86,7 @@ Namespace GTA
         End Function
 
         Public Sub SetIntoVehicle(vehicle As Vehicle, seat As VehicleSeat)
+            LeaveVehicle()
             _CurrentVehicle = vehicle
             _LastVehicle = vehicle
             VehicleTryingToEnter = Nothing
