@@ -16,14 +16,14 @@ Partial Public Class FuelReloaded3
     ''' <summary>
     ''' Tracks the vehicle the player sits in. A new enabled vehicle joins SavedVehicles and takes
     ''' slot PumpIndex, whose last vehicle leaves the list, and starts with its saved levels or
-    ''' random ones. Until SaveSaves has loaded the save file for this stay in the vehicle, the
-    ''' file's entries tell whether the vehicle is saved there and under which number.
+    ''' random ones. Until SaveLoadFuel has seen the player in this vehicle, the save file's entries
+    ''' tell whether the vehicle is saved there and under which number, before SaveSaves loads it.
     ''' </summary>
     Sub SaveVehicle()
         If Game.Player.Character.IsInVehicle() Then
             Dim v As Vehicle = Game.Player.Character.CurrentVehicle
 
-            If Not MovedFirst And VehicleSaveID = 0 Then
+            If Not SavesLoaded And VehicleSaveID = 0 Then
                 Dim myXmlDocument As New XmlDocument()
                 myXmlDocument.Load(GameDirectory & "\scripts\FuelReloaded3.xml")
                 For Each oNode As XmlNode In myXmlDocument.GetElementsByTagName("Vehicle1")
