@@ -157,10 +157,6 @@ Namespace GTA
             _openDoors.Add(door)
         End Sub
 
-        Public Sub CloseDoor(door As VehicleDoor, instantly As Boolean)
-            _openDoors.Remove(door)
-        End Sub
-
         ''' <summary>Mends the vehicle's damage; no damage is kept here, so nothing changes.</summary>
         Public Sub Repair()
         End Sub

@@ -28,12 +28,6 @@ Namespace GTA
             End Set
         End Property
 
-        Public ReadOnly Property IsAborted As Boolean
-            Get
-                Return _aborted
-            End Get
-        End Property
-
         Public Sub Abort()
             If _aborted Then Return
             _aborted = True
