@@ -301,8 +301,6 @@ Partial Public Class FuelReloaded3
                 Return HeliRefuelingTime
             Case 5
                 Return BoatRefuelingTime
-            Case 8
-                Return MethanolRefuelingTime
             Case Else
                 Return FourWheelsRefuelingTime
         End Select

@@ -5,7 +5,6 @@ Imports GTA.Math
 Namespace GTA
     Public MustInherit Class Entity
         Private Shared _lastHandle As Integer
-        Private _deleted As Boolean
 
         Public ReadOnly Property Handle As Integer
         Public Overridable Property Position As Vector3
@@ -16,17 +15,10 @@ Namespace GTA
             Handle = _lastHandle
         End Sub
 
-        Public Function Exists() As Boolean
-            Return Not _deleted
-        End Function
-
+        ''' <summary>Nothing is deleted here, so every entity the host made exists.</summary>
         Public Shared Function Exists(entity As Entity) As Boolean
-            Return entity IsNot Nothing AndAlso entity.Exists()
+            Return entity IsNot Nothing
         End Function
-
-        Public Sub Delete()
-            _deleted = True
-        End Sub
 
         Public Shared Operator =(left As Entity, right As Entity) As Boolean
             If left Is Nothing OrElse right Is Nothing Then Return left Is right
@@ -266,7 +258,6 @@ Namespace GTA
 
     Public Enum VehicleSeat
         Driver = -1
-        Passenger = 0
     End Enum
 
     Public Enum VehicleDoor
