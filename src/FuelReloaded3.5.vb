@@ -9,9 +9,8 @@ Partial Public Class FuelReloaded3
     Inherits Script
 
     ''' <summary>
-    ''' Rebuilds the gauge rectangles and the range text from the current fuel values. It must run
-    ''' before UI2Draw in the same tick, because UI2Draw draws DistanceLeftText without a null
-    ''' check.
+    ''' Rebuilds the gauge rectangles and the range text from the current fuel values. UI2Draw
+    ''' draws nothing until it has run once.
     ''' </summary>
     Public Sub UpdateFuelHud()
         Dim playerPed As Ped = Game.Player.Character
@@ -270,8 +269,8 @@ Partial Public Class FuelReloaded3
             Return
         End If
 
-        ' An empty gauge hides the whole HUD, including the refuel prompts.
-        If GaugeStep <> 0 Then
+        ' Nothing is drawn until UpdateFuelHud has built the range text.
+        If DistanceLeftText IsNot Nothing Then
             If Game.Player.Character.IsInVehicle AndAlso Entity.Exists(Game.Player.Character.LastVehicle) Then
                 If VehicleType(Game.Player.Character.LastVehicle) <> 0 And Game.Player.Character.LastVehicle.GetPedOnSeat(VehicleSeat.Driver) = Game.Player.Character Then
                     If OneGauge Then

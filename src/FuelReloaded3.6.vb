@@ -448,6 +448,7 @@ Inherits Script
                     DriverHintHeli = False
                     DriverHintBlipOut = False
                     DriverHintEcar = False
+                    DriverHintEcarHybrid = False
                     DriverHintMethanol = False
                 End If
             End If

@@ -31,7 +31,7 @@ Partial Public Class FuelReloaded3
 
             If Not EnableCustomRefuelKey And ContextToRefuel Then
 
-                If VehicleType(Game.Player.Character.LastVehicle) Then
+                If Entity.Exists(Game.Player.Character.LastVehicle) AndAlso VehicleType(Game.Player.Character.LastVehicle) Then
 
                     If VehicleType(Game.Player.Character.LastVehicle) = 6 Then
 

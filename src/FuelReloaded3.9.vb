@@ -68,11 +68,13 @@ Partial Public Class FuelReloaded3
     End Sub
 
     ''' <summary>
-    ''' This runs when the script is aborted. The last vehicle is refilled to its maximum, and the
+    ''' This runs when the script is aborted. The last vehicle, if there is one, is refilled to its maximum, and the
     ''' map markers are removed only if BlipLoaded is set.
     ''' </summary>
     Public Sub ScriptException(sender As Object, e As EventArgs) Handles Me.Aborted
-        Game.Player.Character.LastVehicle.FuelLevel = Game.Player.Character.LastVehicle.FuelLevelMax
+        If Entity.Exists(Game.Player.Character.LastVehicle) Then
+            Game.Player.Character.LastVehicle.FuelLevel = Game.Player.Character.LastVehicle.FuelLevelMax
+        End If
         If BlipLoaded = True Then
             For Each Blip As Blip In SpawnedBlips
                 If Blip.Exists(Blip) Then

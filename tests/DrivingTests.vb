@@ -79,7 +79,10 @@ Public Class DrivingTests
     Public Sub TheGaugeShowsTheLevelAndTheRangeLeft()
         Dim p As New Play()
         Dim v As Vehicle = Play.Car("asea")
+        ' Entering between two HUD updates draws nothing until the next one.
+        p.Tick(10)
         p.Drive(v)
+        Assert.Empty(Host.Texts)
         p.TickCheck()
         Assert.Contains(Host.Rectangles, Function(r) r.Size.Width = 90)
         Assert.Contains(Host.Texts, Function(t) t.Caption = "250km")

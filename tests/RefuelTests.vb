@@ -12,6 +12,9 @@ Public Class RefuelTests
         Dim p As New Play()
         Dim v As Vehicle = AtPump(p)
         Assert.Contains("Horn to refuel.", Host.HelpTexts)
+        p.Script(v) = 0
+        p.TickCheck()
+        Assert.Contains("Horn to refuel.", Host.HelpTexts)
         v.Position = New Vector3(3000, 7000, 30)
         p.TickCheck()
         Assert.DoesNotContain("Horn to refuel.", Host.HelpTexts)
@@ -170,6 +173,9 @@ Public Class RefuelTests
     <Fact>
     Public Sub AHelicopterRefuelsWithTheContextKey()
         Dim p As New Play("CONTEXTTOREFUEL=True")
+        ' On foot before any vehicle the key is ignored.
+        Host.ControlsJustPressed.Add(GTA.Control.Context)
+        p.Tick()
         Dim v As Vehicle = Play.Car("buzzard", VehicleClass.Helicopters)
         v.Position = New Vector3(-725, -1444, 30)
         p.Drive(v)

@@ -27,6 +27,10 @@ Public Class StartTests
     <Fact>
     Public Sub AbortingFillsTheGameTankAndRemovesTheBlips()
         Dim p As New Play()
+        p.Tick(120)
+        p.Script.Abort()
+        Assert.Empty(Host.Errors)
+        p = New Play()
         Dim v As Vehicle = Play.Car("asea")
         p.Drive(v)
         p.Tick(4)
