@@ -7,13 +7,6 @@ Partial Public Class FuelReloaded3
     Inherits Script
 
     ''' <summary>
-    ''' The game tank LinkWithTank2 last wrote, and its vehicle. A tank found lower on the next call
-    ''' lost fuel by itself.
-    ''' </summary>
-    Dim LinkedVehicle As Vehicle
-    Dim LinkedFuelLevel As Single
-
-    ''' <summary>
     ''' Tracks the vehicle the player sits in. A new enabled vehicle joins SavedVehicles and takes
     ''' slot PumpIndex, whose last vehicle leaves the list, and starts with its saved levels or
     ''' random ones. Until SaveLoadFuel has seen the player in this vehicle, the save file's entries
@@ -443,18 +436,12 @@ Partial Public Class FuelReloaded3
 
     ''' <summary>
     ''' Keeps the game's own tank of the tracked vehicle the player sits in at the script's level.
-    ''' What the tank lost by itself since the last call (a leak) is taken from the level too.
     ''' </summary>
     Sub LinkWithTank2()
         If Game.Player.Character.IsInVehicle() And SavedVehicles IsNot Nothing Then
             Dim v As Vehicle = Game.Player.Character.CurrentVehicle
-            If SavedVehicles.Contains(v) And FuelLevelMax(v) > 0 Then
-                If v = LinkedVehicle And v.FuelLevel < LinkedFuelLevel Then
-                    Me(v) = System.Math.Max(0, Me(v) - (LinkedFuelLevel - v.FuelLevel) / FuelLevelMax(v) * 100)
-                End If
+            If SavedVehicles.Contains(v) Then
                 v.FuelLevel = Me(v) * FuelLevelMax(v) / 100
-                LinkedVehicle = v
-                LinkedFuelLevel = v.FuelLevel
             End If
         End If
     End Sub

@@ -85,16 +85,12 @@ Public Class TrackingTests
     End Sub
 
     <Fact>
-    Public Sub TheGameTankFollowsTheLevelAndALeakLowersIt()
+    Public Sub TheGameTankFollowsTheLevel()
         Dim p As New Play()
         Dim v As Vehicle = Play.Car("asea")
         p.Drive(v)
         p.Tick(4)
         Assert.Equal(32.5F, v.FuelLevel, 3)
-        v.FuelLevel = 13
-        p.Tick(4)
-        Assert.Equal(20.0F, p.Script(v), 3)
-        Assert.Equal(13.0F, v.FuelLevel, 3)
     End Sub
 
     <Fact>

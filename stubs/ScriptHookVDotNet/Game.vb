@@ -96,21 +96,12 @@ Namespace GTA
         End Sub
     End Class
 
+    ''' <summary>A text; only its caption is kept.</summary>
     Public Class UIText
         Public Property Caption As String
-        Public Property Position As Point
-        Public Property Scale As Single
-        Public Property Color As Color
-        Public Property Font As Font
-        Public Property Centered As Boolean
 
         Public Sub New(caption As String, position As Point, scale As Single, color As Color, font As Font, centered As Boolean)
             Me.Caption = caption
-            Me.Position = position
-            Me.Scale = scale
-            Me.Color = color
-            Me.Font = font
-            Me.Centered = centered
         End Sub
 
         Public Sub New(caption As String, position As Point, scale As Single, color As Color, font As Font, centered As Boolean, shadow As Boolean, outline As Boolean)
