@@ -250,26 +250,26 @@ Partial Public Class FuelReloaded3
                             Case 8 : CustomBlip8 = b
                             Case 9 : CustomBlip9 = b
                             Case 10 : CustomBlip10 = b
-                            Case 11 : CoilBlip11 = b
-                            Case 12 : CoilBlip12 = b
-                            Case 13 : CoilBlip13 = b
-                            Case 14 : CoilBlip14 = b
-                            Case 15 : CoilBlip15 = b
-                            Case 16 : CoilBlip16 = b
-                            Case 17 : CoilBlip17 = b
-                            Case 18 : CoilBlip18 = b
-                            Case 19 : CoilBlip19 = b
-                            Case 20 : CoilBlip20 = b
-                            Case 21 : CoilBlip21 = b
-                            Case 22 : CoilBlip22 = b
-                            Case 23 : CoilBlip23 = b
-                            Case 24 : CoilBlip24 = b
-                            Case 25 : CoilBlip25 = b
-                            Case 26 : CoilBlip26 = b
-                            Case 27 : CoilBlip27 = b
-                            Case 28 : CoilBlip28 = b
-                            Case 29 : CoilBlip29 = b
-                            Case 30 : CoilBlip30 = b
+                            Case 11 : CustomBlip11 = b
+                            Case 12 : CustomBlip12 = b
+                            Case 13 : CustomBlip13 = b
+                            Case 14 : CustomBlip14 = b
+                            Case 15 : CustomBlip15 = b
+                            Case 16 : CustomBlip16 = b
+                            Case 17 : CustomBlip17 = b
+                            Case 18 : CustomBlip18 = b
+                            Case 19 : CustomBlip19 = b
+                            Case 20 : CustomBlip20 = b
+                            Case 21 : CustomBlip21 = b
+                            Case 22 : CustomBlip22 = b
+                            Case 23 : CustomBlip23 = b
+                            Case 24 : CustomBlip24 = b
+                            Case 25 : CustomBlip25 = b
+                            Case 26 : CustomBlip26 = b
+                            Case 27 : CustomBlip27 = b
+                            Case 28 : CustomBlip28 = b
+                            Case 29 : CustomBlip29 = b
+                            Case 30 : CustomBlip30 = b
                             Case Else : SpawnedBlips.Add(b)
                         End Select
                     Next

@@ -362,16 +362,16 @@ Partial Public Class FuelReloaded3
     Public CoilGaugePosition28 As Vector3
     Public CoilGaugePosition29 As Vector3
     Public CoilGaugePosition30 As Vector3
-    Public HybridCoilGaugePosition As Vector3
-    Public HybridCoilGaugePosition2 As Vector3
-    Public HybridCoilGaugePosition3 As Vector3
-    Public HybridCoilGaugePosition4 As Vector3
-    Public HybridCoilGaugePosition5 As Vector3
-    Public HybridCoilGaugePosition6 As Vector3
-    Public HybridCoilGaugePosition7 As Vector3
-    Public HybridCoilGaugePosition8 As Vector3
-    Public HybridCoilGaugePosition9 As Vector3
-    Public HybridCoilGaugePosition10 As Vector3
+    Public CoilHeliPosition As Vector3
+    Public CoilHeliPosition2 As Vector3
+    Public CoilHeliPosition3 As Vector3
+    Public CoilHeliPosition4 As Vector3
+    Public CoilHeliPosition5 As Vector3
+    Public CoilHeliPosition6 As Vector3
+    Public CoilHeliPosition7 As Vector3
+    Public CoilHeliPosition8 As Vector3
+    Public CoilHeliPosition9 As Vector3
+    Public CoilHeliPosition10 As Vector3
     Public CoilPlanePosition As Vector3
     Public CoilPlanePosition2 As Vector3
     Public CoilPlanePosition3 As Vector3
@@ -487,26 +487,26 @@ Partial Public Class FuelReloaded3
     Public CustomBlip8 As Blip
     Public CustomBlip9 As Blip
     Public CustomBlip10 As Blip
-    Public CoilBlip11 As Blip
-    Public CoilBlip12 As Blip
-    Public CoilBlip13 As Blip
-    Public CoilBlip14 As Blip
-    Public CoilBlip15 As Blip
-    Public CoilBlip16 As Blip
-    Public CoilBlip17 As Blip
-    Public CoilBlip18 As Blip
-    Public CoilBlip19 As Blip
-    Public CoilBlip20 As Blip
-    Public CoilBlip21 As Blip
-    Public CoilBlip22 As Blip
-    Public CoilBlip23 As Blip
-    Public CoilBlip24 As Blip
-    Public CoilBlip25 As Blip
-    Public CoilBlip26 As Blip
-    Public CoilBlip27 As Blip
-    Public CoilBlip28 As Blip
-    Public CoilBlip29 As Blip
-    Public CoilBlip30 As Blip
+    Public CustomBlip11 As Blip
+    Public CustomBlip12 As Blip
+    Public CustomBlip13 As Blip
+    Public CustomBlip14 As Blip
+    Public CustomBlip15 As Blip
+    Public CustomBlip16 As Blip
+    Public CustomBlip17 As Blip
+    Public CustomBlip18 As Blip
+    Public CustomBlip19 As Blip
+    Public CustomBlip20 As Blip
+    Public CustomBlip21 As Blip
+    Public CustomBlip22 As Blip
+    Public CustomBlip23 As Blip
+    Public CustomBlip24 As Blip
+    Public CustomBlip25 As Blip
+    Public CustomBlip26 As Blip
+    Public CustomBlip27 As Blip
+    Public CustomBlip28 As Blip
+    Public CustomBlip29 As Blip
+    Public CustomBlip30 As Blip
     ''' <summary>
     ''' VB integer arithmetic is overflow-checked by default. Stepping an Int16 such as PumpIndex,
     ''' GaugeStep or GaugeStepSecondary past 32767 throws OverflowException instead of wrapping to
