@@ -1132,9 +1132,9 @@ Partial Public Class FuelReloaded3
         ' These copies must stay after the GAUGEX to GAUGEHEIGHT reads. If they moved earlier,
         ' they would take the values from before this call.
         GasBoxX = GaugeX
-        gasy = GaugeY
-        gasw = GaugeWidth
-        gash = GaugeHeight
+        GasBoxY = GaugeY
+        GasBoxWidth = GaugeWidth
+        GasBoxHeight = GaugeHeight
         ' The file supplies only X and Y; every station position gets a fixed Z of 30. In each
         ' set, the first field has no number suffix and the rest run upward from 2. Each field
         ' takes the station entry with the same number, so CoilGaugePosition uses STATION1 and

@@ -36,35 +36,36 @@ Partial Public Class FuelReloaded3
                     Else
                         GaugeStep = Convert.ToInt16(Me(Game.Player.Character.LastVehicle))
                     End If
-                    PromptPosition1 = New Point(GasBoxX, gasy)
-                    size1 = New Size(gasw, gash)
-                    rect1 = New UIRectangle(PromptPosition1, size1, color1)
-                    PromptPosition2 = New Point(GasBoxX + 1, gasy + 1)
-                    ' Width scales so that a reading of 100 fills the box. With gasw = 200 and
-                    ' GaugeStep = 50 the bar is 100 px. gasw * GaugeStep is an Int16 product, so
-                    ' it must stay within 32767, which means gasw at most 327 for a full gauge.
+                    GaugePosition1 = New Point(GasBoxX, GasBoxY)
+                    size1 = New Size(GasBoxWidth, GasBoxHeight)
+                    rect1 = New UIRectangle(GaugePosition1, size1, color1)
+                    GaugePosition2 = New Point(GasBoxX + 1, GasBoxY + 1)
+                    ' Width scales so that a reading of 100 fills the box. With GasBoxWidth = 200
+                    ' and GaugeStep = 50 the bar is 100 px. GasBoxWidth * GaugeStep is an Int16
+                    ' product, so it must stay within 32767, which means GasBoxWidth at most 327
+                    ' for a full gauge.
                     ' The Double quotient is rounded to an Integer for Size.
-                    size2 = New Size((gasw * GaugeStep) / 100, gash - 2)
+                    size2 = New Size((GasBoxWidth * GaugeStep) / 100, GasBoxHeight - 2)
                     ' Pick the bar colour by type: type 6 uses color4, type 7 color6, type 8
                     ' color7, and the rest color2.
                     If LowFuelFlag = False Then
                         If VehicleType(Game.Player.Character.LastVehicle) = 6 Then
-                            rect2 = New UIRectangle(PromptPosition2, size2, color4)
+                            rect2 = New UIRectangle(GaugePosition2, size2, color4)
                         Else
                             If VehicleType(Game.Player.Character.LastVehicle) = 7 Then
-                                rect2 = New UIRectangle(PromptPosition2, size2, color6)
+                                rect2 = New UIRectangle(GaugePosition2, size2, color6)
                             Else
                                 If VehicleType(Game.Player.Character.LastVehicle) = 8 Then
-                                    rect2 = New UIRectangle(PromptPosition2, size2, color7)
+                                    rect2 = New UIRectangle(GaugePosition2, size2, color7)
                                 Else
-                                    rect2 = New UIRectangle(PromptPosition2, size2, color2)
+                                    rect2 = New UIRectangle(GaugePosition2, size2, color2)
                                 End If
                             End If
                         End If
                     End If
                     ' The low-fuel colour is set last, so it overrides the per-type colour.
                     If LowFuelFlag = True Then
-                        rect2 = New UIRectangle(PromptPosition2, size2, color3)
+                        rect2 = New UIRectangle(GaugePosition2, size2, color3)
                     End If
                     If IsVehicleEnabled(Game.Player.Character.LastVehicle) Then
                         ' The low-fuel text is held back while any station prompt or a refuel is
@@ -101,36 +102,36 @@ Partial Public Class FuelReloaded3
                     If VehicleType(Game.Player.Character.LastVehicle) = 7 Or VehicleType(Game.Player.Character.LastVehicle) = 8 Then
                         GaugeStep = Convert.ToInt16(Me(Game.Player.Character.LastVehicle))
                         GaugeStepSecondary = Convert.ToInt16(FuelValue2(Game.Player.Character.LastVehicle))
-                        PromptPosition1 = New Point(GasBoxX, gasy)
-                        size1 = New Size(gasw, gash)
-                        rect1 = New UIRectangle(PromptPosition1, size1, color1)
-                        PromptPosition2 = New Point(GasBoxX + 1, gasy + 1)
-                        ' Dividing by 200 caps each half bar at half the box width. With gasw =
-                        ' 200, a full primary tank is 100 px.
-                        size2 = New Size((gasw * GaugeStep) / 200, gash - 2)
+                        GaugePosition1 = New Point(GasBoxX, GasBoxY)
+                        size1 = New Size(GasBoxWidth, GasBoxHeight)
+                        rect1 = New UIRectangle(GaugePosition1, size1, color1)
+                        GaugePosition2 = New Point(GasBoxX + 1, GasBoxY + 1)
+                        ' Dividing by 200 caps each half bar at half the box width. With
+                        ' GasBoxWidth = 200, a full primary tank is 100 px.
+                        size2 = New Size((GasBoxWidth * GaugeStep) / 200, GasBoxHeight - 2)
                         ' The secondary bar starts at the box midpoint plus the 1 px border. With
-                        ' gasw = 200 it starts at GasBoxX + 101.
-                        PromptPosition3 = New Point(GasBoxX + 1 + (gasw / 2), gasy + 1)
-                        size3 = New Size((gasw * GaugeStepSecondary) / 200, gash - 2)
+                        ' GasBoxWidth = 200 it starts at GasBoxX + 101.
+                        GaugePosition3 = New Point(GasBoxX + 1 + (GasBoxWidth / 2), GasBoxY + 1)
+                        size3 = New Size((GasBoxWidth * GaugeStepSecondary) / 200, GasBoxHeight - 2)
                         ' Only types 7 and 8 reach here, so one of these two branches always sets
                         ' rect2 when fuel is not low.
                         If LowFuelFlag = False Then
                             If VehicleType(Game.Player.Character.LastVehicle) = 7 Then
-                                rect2 = New UIRectangle(PromptPosition2, size2, color2)
+                                rect2 = New UIRectangle(GaugePosition2, size2, color2)
                             Else
                                 If VehicleType(Game.Player.Character.LastVehicle) = 8 Then
-                                    rect2 = New UIRectangle(PromptPosition2, size2, color7)
+                                    rect2 = New UIRectangle(GaugePosition2, size2, color7)
                                 End If
                             End If
                         End If
                         If LowFuelFlagSecondary = False Then
-                            rect3 = New UIRectangle(PromptPosition3, size3, color4)
+                            rect3 = New UIRectangle(GaugePosition3, size3, color4)
                         End If
                         If LowFuelFlag = True Then
-                            rect2 = New UIRectangle(PromptPosition2, size2, color3)
+                            rect2 = New UIRectangle(GaugePosition2, size2, color3)
                         End If
                         If LowFuelFlagSecondary = True Then
-                            rect3 = New UIRectangle(PromptPosition3, size3, color3)
+                            rect3 = New UIRectangle(GaugePosition3, size3, color3)
                         End If
                         If IsVehicleEnabled(Game.Player.Character.LastVehicle) Then
                             ' Both tanks must be low before the dual-gauge warning appears.
@@ -165,20 +166,20 @@ Partial Public Class FuelReloaded3
                     Else
                         ' Every other type uses one full-width bar.
                         GaugeStep = Convert.ToInt16(Me(Game.Player.Character.LastVehicle))
-                        PromptPosition1 = New Point(GasBoxX, gasy)
-                        size1 = New Size(gasw, gash)
-                        rect1 = New UIRectangle(PromptPosition1, size1, color1)
-                        PromptPosition2 = New Point(GasBoxX + 1, gasy + 1)
-                        size2 = New Size((gasw * GaugeStep) / 100, gash - 2)
+                        GaugePosition1 = New Point(GasBoxX, GasBoxY)
+                        size1 = New Size(GasBoxWidth, GasBoxHeight)
+                        rect1 = New UIRectangle(GaugePosition1, size1, color1)
+                        GaugePosition2 = New Point(GasBoxX + 1, GasBoxY + 1)
+                        size2 = New Size((GasBoxWidth * GaugeStep) / 100, GasBoxHeight - 2)
                         If LowFuelFlag = False Then
                             If VehicleType(Game.Player.Character.LastVehicle) = 6 Then
-                                rect2 = New UIRectangle(PromptPosition2, size2, color4)
+                                rect2 = New UIRectangle(GaugePosition2, size2, color4)
                             Else
-                                rect2 = New UIRectangle(PromptPosition2, size2, color2)
+                                rect2 = New UIRectangle(GaugePosition2, size2, color2)
                             End If
                         End If
                         If LowFuelFlag = True Then
-                            rect2 = New UIRectangle(PromptPosition2, size2, color3)
+                            rect2 = New UIRectangle(GaugePosition2, size2, color3)
                         End If
                         If IsVehicleEnabled(Game.Player.Character.LastVehicle) Then
                             If LowFuelHint = True And LowFuelFlag = True And DriverHintShown = False And DriverHintBlipIn = False And DriverHintPlane = False And DriverHintHeli = False And DriverHintBlipOut = False And DriverHintEcar = False And DriverHintMethanol = False And Disabled = False Then

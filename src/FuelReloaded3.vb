@@ -325,9 +325,9 @@ Partial Public Class FuelReloaded3
     ''' Int16 screen values, limited to -32768 to 32767.
     ''' </summary>
     Public GasBoxX As Int16
-    Public gasy As Int16
-    Public gasw As Int16
-    Public gash As Int16
+    Public GasBoxY As Int16
+    Public GasBoxWidth As Int16
+    Public GasBoxHeight As Int16
     ''' <summary>
     ''' Vector3 is a structure, so any position field never assigned reads as (0, 0, 0) rather than
     ''' Nothing. It cannot be told apart from a real point at the world origin.
@@ -595,9 +595,9 @@ Partial Public Class FuelReloaded3
     Dim sume20 As Single
 #End Region
 #Region "Draw Gauge Objects"
-    Dim PromptPosition1 As Point
-    Dim PromptPosition2 As Point
-    Dim PromptPosition3 As Point
+    Dim GaugePosition1 As Point
+    Dim GaugePosition2 As Point
+    Dim GaugePosition3 As Point
     ''' <summary>
     ''' Size and Point are structures, so unassigned ones are 0 by 0 and (0, 0).
     ''' </summary>
