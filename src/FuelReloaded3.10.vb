@@ -7,10 +7,10 @@ Partial Public Class FuelReloaded3
     Inherits Script
 
     ''' <summary>
-    ''' Tracks the vehicle the player sits in. A new enabled vehicle joins SavedVehicles and takes
-    ''' slot PumpIndex, whose last vehicle leaves the list, and starts with its saved levels or
-    ''' random ones. Until SaveLoadFuel has seen the player in this vehicle, the save file's entries
-    ''' tell whether the vehicle is saved there and under which number, before SaveSaves loads it.
+    ''' Tracks the vehicle the player sits in. A new enabled vehicle joins SavedVehicles and takes slot
+    ''' NextVehicleSlot, whose last vehicle leaves the list, and starts with its saved levels or random
+    ''' ones. Until SaveLoadFuel has seen the player in this vehicle, the save file's entries tell
+    ''' whether the vehicle is saved there and under which number, before SaveSaves loads it.
     ''' </summary>
     Sub SaveVehicle()
         If Game.Player.Character.IsInVehicle() Then
@@ -63,14 +63,14 @@ Partial Public Class FuelReloaded3
                 End If
                 If Not SavedVehicles.Contains(v) Then
                     For Each old As Vehicle In SavedVehicles.ToArray()
-                        If VehicleID(old) = PumpIndex Then
+                        If VehicleID(old) = NextVehicleSlot Then
                             SavedVehicles.Remove(old)
                         End If
                     Next
                     SavedVehicles.Add(v)
-                    VehicleID(v) = PumpIndex
-                    PumpIndex = PumpIndex + 1
-                    If PumpIndex > 20 Then PumpIndex = 1
+                    VehicleID(v) = NextVehicleSlot
+                    NextVehicleSlot = NextVehicleSlot + 1
+                    If NextVehicleSlot > 20 Then NextVehicleSlot = 1
 
                     ' The slot keeps nothing of the vehicle that held it before.
                     Dim rnd As New Random()
@@ -175,7 +175,7 @@ Partial Public Class FuelReloaded3
                     End If
                 End If
 
-                If EcarBlipToggle And Not BlipLoaded Then
+                If BlipsOn And Not BlipLoaded Then
                     Dim stations As New List(Of Vector3)
                     Dim custom As New List(Of Vector3)
                     Select Case VehicleType(v)
@@ -344,17 +344,17 @@ Partial Public Class FuelReloaded3
     End Function
 
     ''' <summary>
-    ''' Fills the last vehicle while a pump refuel runs (Disabled), with its engine off, and charges
-    ''' every tracked vehicle on charge: fast ones by the host's frame time, slow ones by the in-game
-    ''' hours since dhour.
+    ''' Fills the last vehicle while a pump refuel runs (Refueling), with its engine off, and
+    ''' charges every tracked vehicle on charge: fast ones by the host's frame time, slow ones by the
+    ''' in-game hours since dhour.
     ''' </summary>
     Sub Refuel()
         Dim v As Vehicle = Game.Player.Character.LastVehicle
-        If Disabled And Entity.Exists(v) AndAlso SavedVehicles IsNot Nothing AndAlso SavedVehicles.Contains(v) Then
+        If Refueling And Entity.Exists(v) AndAlso SavedVehicles IsNot Nothing AndAlso SavedVehicles.Contains(v) Then
             If (VehicleType(v) >= 1 And VehicleType(v) <= 5) Or VehicleType(v) = 7 Then
                 v.EngineRunning = False
                 If AddFuel(v, 100 / RefuelingTime(v) * Game.LastFrameTime, FullPrice(v)) Then
-                    Disabled = False
+                    Refueling = False
                     v.EngineRunning = True
                 End If
             End If
@@ -394,12 +394,12 @@ Partial Public Class FuelReloaded3
     End Sub
 
     ''' <summary>
-    ''' Fills the methanol level of a methanol car at a methanol station while Disabled, as Refuel
+    ''' Fills the methanol level of a methanol car at a methanol station while Refueling, as Refuel
     ''' does at a pump.
     ''' </summary>
     Sub MethanolRefuel()
         Dim v As Vehicle = Game.Player.Character.LastVehicle
-        If Disabled And Entity.Exists(v) AndAlso SavedVehicles IsNot Nothing AndAlso SavedVehicles.Contains(v) AndAlso VehicleType(v) = 8 Then
+        If Refueling And Entity.Exists(v) AndAlso SavedVehicles IsNot Nothing AndAlso SavedVehicles.Contains(v) AndAlso VehicleType(v) = 8 Then
             Dim fl As Boolean = False
             For Each pos As Vector3 In GasStationsMethanol
                 If v.Position.DistanceTo2D(pos) < 12 Then
@@ -414,7 +414,7 @@ Partial Public Class FuelReloaded3
             If fl Then
                 v.EngineRunning = False
                 If AddFuel(v, 100 / MethanolRefuelingTime * Game.LastFrameTime, MethanolFullPrice) Then
-                    Disabled = False
+                    Refueling = False
                     v.EngineRunning = True
                 End If
             End If
@@ -451,7 +451,7 @@ Partial Public Class FuelReloaded3
     ''' </summary>
     Sub KeyPressed(sender As Object, e As KeyEventArgs) Handles MyBase.KeyDown
         If settingsloaded And EnableToggleBlipsKey And e.KeyCode = ToggleBlipsKey Then
-            EcarBlipToggle = Not EcarBlipToggle
+            BlipsOn = Not BlipsOn
         End If
         If settingsloaded And Entity.Exists(Game.Player.Character.LastVehicle) Then
             Dim v As Vehicle = Game.Player.Character.LastVehicle
@@ -464,10 +464,10 @@ Partial Public Class FuelReloaded3
             End If
 
             If EnableFastRefuelKey And e.KeyCode = FastRefuelKey And SavedVehicles IsNot Nothing AndAlso SavedVehicles.Contains(v) Then
-                If Disabled Or DriverHintShown Or DriverHintBlipIn Or DriverHintBlipOut Or DriverHintPlane Or DriverHintHeli Or DriverHintMethanol Then
+                If Refueling Or DriverHintCar Or DriverHintBike Or DriverHintBoat Or DriverHintPlane Or DriverHintHeli Or DriverHintMethanol Then
                     AddFuel(v, 100, FullPrice(v))
-                    If Disabled Then
-                        Disabled = False
+                    If Refueling Then
+                        Refueling = False
                         v.EngineRunning = True
                     End If
                 End If

@@ -126,10 +126,10 @@ Partial Public Class FuelReloaded3
     Property LowFuelFlag As Boolean = False
     Property LowFuelFlagSecondary As Boolean = False
     Property BlipLoaded As Boolean = False
-    Property EcarBlipToggle As Boolean = False
-    Property DriverHintShown As Boolean = False
-    Property DriverHintBlipIn As Boolean = False
-    Property DriverHintBlipOut As Boolean = False
+    Property BlipsOn As Boolean = False
+    Property DriverHintCar As Boolean = False
+    Property DriverHintBike As Boolean = False
+    Property DriverHintBoat As Boolean = False
     Property DriverHintPlane As Boolean = False
     Property DriverHintHeli As Boolean = False
     Property DriverHintEcar As Boolean = False
@@ -157,7 +157,7 @@ Partial Public Class FuelReloaded3
     Property color4 As Color = Color.FromArgb(200, 0, 183, 255)
     Property color6 As Color = Color.FromArgb(255, 120, 255, 171)
     Property color7 As Color = Color.FromArgb(255, 165, 0, 255)
-    Property Disabled As Boolean = False
+    Property Refueling As Boolean = False
     Property RefuelFlag1 As Boolean = False
     Property RefuelFlag2 As Boolean = False
     Property RefuelFlag3 As Boolean = False

@@ -572,7 +572,7 @@ Partial Public Class FuelReloaded3
         If temp = "False" Then EnableBlipsInTheStart = False
         ' This copy must follow the ENABLEBLIPSINTHESTART read. If it moved above that read, the
         ' toggle would take the flag's earlier value instead of the one from the file.
-        EcarBlipToggle = EnableBlipsInTheStart
+        BlipsOn = EnableBlipsInTheStart
         temp = Settings.GetValue("SETTINGS", "ENABLETOGGLEBLIPSKEY")
         If temp = "True" Then EnableToggleBlipsKey = True
         If temp = "False" Then EnableToggleBlipsKey = False

@@ -70,7 +70,7 @@ Partial Public Class FuelReloaded3
                     If IsVehicleEnabled(Game.Player.Character.LastVehicle) Then
                         ' The low-fuel text is held back while any station prompt or a refuel is
                         ' active, so it never competes with the prompt UI2Draw shows.
-                        If LowFuelHint = True And LowFuelFlag = True And DriverHintShown = False And DriverHintBlipIn = False And DriverHintPlane = False And DriverHintHeli = False And DriverHintBlipOut = False And DriverHintEcar = False And DriverHintMethanol = False And Disabled = False Then
+                        If LowFuelHint = True And LowFuelFlag = True And DriverHintCar = False And DriverHintBike = False And DriverHintPlane = False And DriverHintHeli = False And DriverHintBoat = False And DriverHintEcar = False And DriverHintMethanol = False And Refueling = False Then
                             Dim lf As String
                             Dim ranout As String
                             ' Type 6 gets battery wording, type 7 gets energy wording, and all
@@ -135,7 +135,7 @@ Partial Public Class FuelReloaded3
                         End If
                         If IsVehicleEnabled(Game.Player.Character.LastVehicle) Then
                             ' Both tanks must be low before the dual-gauge warning appears.
-                            If LowFuelHint = True And LowFuelFlag = True And LowFuelFlagSecondary = True And DriverHintShown = False And DriverHintBlipIn = False And DriverHintPlane = False And DriverHintHeli = False And DriverHintBlipOut = False And DriverHintEcar = False And DriverHintMethanol = False And Disabled = False Then
+                            If LowFuelHint = True And LowFuelFlag = True And LowFuelFlagSecondary = True And DriverHintCar = False And DriverHintBike = False And DriverHintPlane = False And DriverHintHeli = False And DriverHintBoat = False And DriverHintEcar = False And DriverHintMethanol = False And Refueling = False Then
                                 Dim lf As String
                                 Dim ranout As String
                                 lf = "Low fuel."
@@ -182,7 +182,7 @@ Partial Public Class FuelReloaded3
                             rect2 = New UIRectangle(GaugePosition2, size2, color3)
                         End If
                         If IsVehicleEnabled(Game.Player.Character.LastVehicle) Then
-                            If LowFuelHint = True And LowFuelFlag = True And DriverHintShown = False And DriverHintBlipIn = False And DriverHintPlane = False And DriverHintHeli = False And DriverHintBlipOut = False And DriverHintEcar = False And DriverHintMethanol = False And Disabled = False Then
+                            If LowFuelHint = True And LowFuelFlag = True And DriverHintCar = False And DriverHintBike = False And DriverHintPlane = False And DriverHintHeli = False And DriverHintBoat = False And DriverHintEcar = False And DriverHintMethanol = False And Refueling = False Then
                                 Dim lf As String
                                 Dim ranout As String
                                 If VehicleType(Game.Player.Character.LastVehicle) <> 6 Then
@@ -313,10 +313,10 @@ Partial Public Class FuelReloaded3
                         If ContextToRefuel Then
                             ' Each flag is checked on its own. If several are set, each prompt is
                             ' sent in this order within the same frame.
-                            If DriverHintShown Then
+                            If DriverHintCar Then
                                 DisplayHelpTextThisFrame("Press ~INPUT_CONTEXT~ to refuel.")
                             End If
-                            If DriverHintBlipIn Then
+                            If DriverHintBike Then
                                 DisplayHelpTextThisFrame("Press ~INPUT_CONTEXT~ to refuel.")
                             End If
                             If DriverHintPlane Then
@@ -325,7 +325,7 @@ Partial Public Class FuelReloaded3
                             If DriverHintHeli Then
                                 DisplayHelpTextThisFrame("Press ~INPUT_CONTEXT~ to refuel.")
                             End If
-                            If DriverHintBlipOut Then
+                            If DriverHintBoat Then
                                 DisplayHelpTextThisFrame("Press ~INPUT_CONTEXT~ to refuel.")
                             End If
                             If DriverHintEcar Then
@@ -337,7 +337,7 @@ Partial Public Class FuelReloaded3
                             If DriverHintMethanol Then
                                 DisplayHelpTextThisFrame("Press ~INPUT_CONTEXT~ to refuel methanol tank.")
                             End If
-                            If Disabled Then
+                            If Refueling Then
                                 DisplayHelpTextThisFrame("Press ~INPUT_CONTEXT~ again to stop refueling.")
                             End If
                             ' Recharging prompts appear only while the player is still inside the
@@ -349,10 +349,10 @@ Partial Public Class FuelReloaded3
                                 DisplayHelpTextThisFrame("Go sleep to accelerate recharging. Press ~INPUT_CONTEXT~ again to stop recharging.")
                             End If
                         Else
-                            If DriverHintShown Then
+                            If DriverHintCar Then
                                 DisplayHelpTextThisFrame("Horn to refuel.")
                             End If
-                            If DriverHintBlipIn Then
+                            If DriverHintBike Then
                                 DisplayHelpTextThisFrame("Horn to refuel.")
                             End If
                             If DriverHintPlane Then
@@ -361,7 +361,7 @@ Partial Public Class FuelReloaded3
                             If DriverHintHeli Then
                                 DisplayHelpTextThisFrame("Horn to refuel.")
                             End If
-                            If DriverHintBlipOut Then
+                            If DriverHintBoat Then
                                 DisplayHelpTextThisFrame("Horn to refuel.")
                             End If
                             If DriverHintEcar Then
@@ -373,7 +373,7 @@ Partial Public Class FuelReloaded3
                             If DriverHintMethanol Then
                                 DisplayHelpTextThisFrame("Horn to refuel methanol tank.")
                             End If
-                            If Disabled Then
+                            If Refueling Then
                                 DisplayHelpTextThisFrame("Horn again to stop refueling.")
                             End If
                             If Recharge(Game.Player.Character.LastVehicle) And FastCharge(Game.Player.Character.LastVehicle) And Game.Player.Character.IsInVehicle(Game.Player.Character.LastVehicle) Then
@@ -384,12 +384,12 @@ Partial Public Class FuelReloaded3
                             End If
                         End If
                     Else
-                        If DriverHintShown Then
+                        If DriverHintCar Then
                             ' Keys.ToString gives the enum member name, such as "F" or "NumPad5",
                             ' as the key label.
                             DisplayHelpTextThisFrame("Press " + CustomRefuelKey.ToString + " to refuel.")
                         End If
-                        If DriverHintBlipIn Then
+                        If DriverHintBike Then
                             DisplayHelpTextThisFrame("Press " + CustomRefuelKey.ToString + " to refuel.")
                         End If
                         If DriverHintPlane Then
@@ -398,7 +398,7 @@ Partial Public Class FuelReloaded3
                         If DriverHintHeli Then
                             DisplayHelpTextThisFrame("Press " + CustomRefuelKey.ToString + " to refuel.")
                         End If
-                        If DriverHintBlipOut Then
+                        If DriverHintBoat Then
                             DisplayHelpTextThisFrame("Press " + CustomRefuelKey.ToString + " to refuel.")
                         End If
                         If DriverHintEcar Then
@@ -410,7 +410,7 @@ Partial Public Class FuelReloaded3
                         If DriverHintMethanol Then
                             DisplayHelpTextThisFrame("Press " + CustomRefuelKey.ToString + " to refuel methanol tank.")
                         End If
-                        If Disabled Then
+                        If Refueling Then
                             DisplayHelpTextThisFrame("Press " + CustomRefuelKey.ToString + " again to stop refueling.")
                         End If
                         If Recharge(Game.Player.Character.LastVehicle) And FastCharge(Game.Player.Character.LastVehicle) And Game.Player.Character.IsInVehicle(Game.Player.Character.LastVehicle) Then
@@ -426,11 +426,11 @@ Partial Public Class FuelReloaded3
     End Sub
 
     ''' <summary>
-    ''' Runs when the player is on foot or EcarBlipToggle is off. Blips are removed only if they
+    ''' Runs when the player is on foot or BlipsOn is off. Blips are removed only if they
     ''' were loaded, but the refuel and hint state is reset either way.
     ''' </summary>
     Public Sub RemoveBlips()
-        If Game.Player.Character.IsInVehicle = False Or EcarBlipToggle = False Then
+        If Game.Player.Character.IsInVehicle = False Or BlipsOn = False Then
             If BlipLoaded = True Then
                 ' Each blip's Blip.Exists check skips entries that are already gone.
                 For Each b As Blip In Me.SpawnedBlips
@@ -530,11 +530,11 @@ Partial Public Class FuelReloaded3
             End If
             ' Ends any refuel in progress and clears every prompt, so nothing carries over to the
             ' next vehicle.
-            Disabled = False
+            Refueling = False
             LowFuelFlag = False
-            DriverHintShown = False
-            DriverHintBlipIn = False
-            DriverHintBlipOut = False
+            DriverHintCar = False
+            DriverHintBike = False
+            DriverHintBoat = False
             DriverHintPlane = False
             DriverHintHeli = False
             DriverHintEcar = False
@@ -547,9 +547,9 @@ Partial Public Class FuelReloaded3
     ''' is no longer recharging.
     ''' </summary>
     Public Sub Paying()
-        ' While Disabled is True a refuel is running and the bill keeps growing, so nothing is
+        ' While Refueling is True a refuel is running and the bill keeps growing, so nothing is
         ' charged yet.
-        If Disabled = False Then
+        If Refueling = False Then
             If sum > 0 Then
                 ' The fraction is added only when there is an integer bill. For example, sum = 40
                 ' and sumf = 2.6 deducts 43. If sum is 0, sumf is kept for the next bill.

@@ -7,14 +7,14 @@ Inherits Script
     ''' <summary>
     ''' Sets hint flags but never clears one, so a flag stays true until IsNotInStation clears it.
     ''' Both must run each tick for the hints to follow the player. Nothing is set on foot, while
-    ''' Disabled, at speed 2.0 or more, or when the player is not in the driver seat.
+    ''' Refueling, at speed 2.0 or more, or when the player is not in the driver seat.
     ''' </summary>
     Public Sub IsInStation()
         If Game.Player.Character.IsInVehicle = True Then
             ' The 2.0 limit is the same one IsNotInStation clears at. At exactly 2.0, no hint is
             ' set here and the flags listed there are cleared. The driver-seat test keeps a
             ' passenger from getting hints for someone else's vehicle.
-            If Disabled = False And Game.Player.Character.LastVehicle.Speed < 2.0F And Game.Player.Character.LastVehicle.GetPedOnSeat(VehicleSeat.Driver) = Game.Player.Character Then
+            If Refueling = False And Game.Player.Character.LastVehicle.Speed < 2.0F And Game.Player.Character.LastVehicle.GetPedOnSeat(VehicleSeat.Driver) = Game.Player.Character Then
                 If VehicleType(Game.Player.Character.LastVehicle) = 1 Then
                     ' Built-in and custom lists are both searched. An empty list adds nothing, but
                     ' a list left as Nothing makes For Each throw.
@@ -24,12 +24,12 @@ Inherits Script
                         ' so a point exactly 12 away is outside. Loops do not exit on the first
                         ' match, and any match leaves the flag true.
                         If Game.Player.Character.Position.DistanceTo2D(pos) < 12 Then
-                            DriverHintShown = True
+                            DriverHintCar = True
                         End If
                     Next
                     For Each pos As Vector3 In GasStationsCustom
                         If Game.Player.Character.Position.DistanceTo2D(pos) < 12 Then
-                            DriverHintShown = True
+                            DriverHintCar = True
                         End If
                     Next
                 End If
@@ -68,17 +68,17 @@ Inherits Script
                     Next
                 End If
 
-                ' Uses the same pumps and 12 radius as type 1 but raises DriverHintBlipIn instead
-                ' of DriverHintShown.
+                ' Uses the same pumps and 12 radius as type 1 but raises DriverHintBike instead
+                ' of DriverHintCar.
                 If VehicleType(Game.Player.Character.LastVehicle) = 2 Then
                     For Each pos As Vector3 In GasStations
                         If Game.Player.Character.Position.DistanceTo2D(pos) < 12 Then
-                            DriverHintBlipIn = True
+                            DriverHintBike = True
                         End If
                     Next
                     For Each pos As Vector3 In GasStationsCustom
                         If Game.Player.Character.Position.DistanceTo2D(pos) < 12 Then
-                            DriverHintBlipIn = True
+                            DriverHintBike = True
                         End If
                     Next
                 End If
@@ -116,27 +116,27 @@ Inherits Script
                     ' Boats use a radius of 25 with no ground check.
                     For Each pos As Vector3 In GasStationsBoat
                         If Game.Player.Character.Position.DistanceTo2D(pos) < 25 Then
-                            DriverHintBlipOut = True
+                            DriverHintBoat = True
                         End If
                     Next
                     For Each pos As Vector3 In GasStationsCustomBoat
                         If Game.Player.Character.Position.DistanceTo2D(pos) < 25 Then
-                            DriverHintBlipOut = True
+                            DriverHintBoat = True
                         End If
                     Next
                 End If
 
-                ' Type 7 checks both fuel pumps and chargers, so it can raise DriverHintShown and
+                ' Type 7 checks both fuel pumps and chargers, so it can raise DriverHintCar and
                 ' a charger flag at the same time.
                 If VehicleType(Game.Player.Character.LastVehicle) = 7 Then
                     For Each pos As Vector3 In GasStations
                         If Game.Player.Character.Position.DistanceTo2D(pos) < 12 Then
-                            DriverHintShown = True
+                            DriverHintCar = True
                         End If
                     Next
                     For Each pos As Vector3 In GasStationsCustom
                         If Game.Player.Character.Position.DistanceTo2D(pos) < 12 Then
-                            DriverHintShown = True
+                            DriverHintCar = True
                         End If
                     Next
                     For Each pos As Vector3 In GasStationsECar
@@ -225,7 +225,7 @@ Inherits Script
         ' On foot nothing is cleared, so flags set in a vehicle stay true after the player leaves
         ' it.
         If Game.Player.Character.IsInVehicle = True Then
-            If Disabled = False Then
+            If Refueling = False Then
                 ' fl is reset at the start of each group, so one kind's result cannot keep another
                 ' kind's flag alive.
                 Dim fl As Boolean = False
@@ -245,7 +245,7 @@ Inherits Script
                         End If
                     Next
                     If fl = False Then
-                        DriverHintShown = False
+                        DriverHintCar = False
                     End If
                 End If
 
@@ -292,7 +292,7 @@ Inherits Script
                         End If
                     Next
                     If fl = False Then
-                        DriverHintBlipIn = False
+                        DriverHintBike = False
                     End If
                 End If
 
@@ -343,7 +343,7 @@ Inherits Script
                         End If
                     Next
                     If fl = False Then
-                        DriverHintBlipOut = False
+                        DriverHintBoat = False
                     End If
                 End If
 
@@ -360,10 +360,10 @@ Inherits Script
                         End If
                     Next
                     ' For type 7, the fuel flag and the charger flags are decided separately.
-                    ' Leaving the pumps while next to a charger clears DriverHintShown but keeps
+                    ' Leaving the pumps while next to a charger clears DriverHintCar but keeps
                     ' the charger flags.
                     If fl = False Then
-                        DriverHintShown = False
+                        DriverHintCar = False
                     End If
 
                     fl = False
@@ -442,11 +442,11 @@ Inherits Script
                 ' ends plane and helicopter hints after take-off. It runs for every vehicle type,
                 ' including types that no block above matched.
                 If Game.Player.Character.LastVehicle.Speed >= 2.0F Then
-                    DriverHintShown = False
-                    DriverHintBlipIn = False
+                    DriverHintCar = False
+                    DriverHintBike = False
                     DriverHintPlane = False
                     DriverHintHeli = False
-                    DriverHintBlipOut = False
+                    DriverHintBoat = False
                     DriverHintEcar = False
                     DriverHintEcarHybrid = False
                     DriverHintMethanol = False

@@ -81,37 +81,37 @@ Partial Public Class FuelReloaded3
 
                         ' As on the horn path, KeyDown is cleared only when a fuel hint matches,
                         ' so an unmatched press reaches the charge steps below.
-                        If Not Disabled Then
+                        If Not Refueling Then
 
                             If KeyDown = True Then
 
-                                If DriverHintShown Then
+                                If DriverHintCar Then
 
-                                    Disabled = True
-                                    DriverHintShown = False
+                                    Refueling = True
+                                    DriverHintCar = False
                                     KeyDown = False
 
                                 End If
 
-                                If DriverHintBlipIn Then
+                                If DriverHintBike Then
 
-                                    Disabled = True
-                                    DriverHintBlipIn = False
+                                    Refueling = True
+                                    DriverHintBike = False
                                     KeyDown = False
 
                                 End If
 
-                                If DriverHintBlipOut Then
+                                If DriverHintBoat Then
 
-                                    Disabled = True
-                                    DriverHintBlipOut = False
+                                    Refueling = True
+                                    DriverHintBoat = False
                                     KeyDown = False
 
                                 End If
 
                                 If DriverHintPlane Then
 
-                                    Disabled = True
+                                    Refueling = True
                                     DriverHintPlane = False
                                     KeyDown = False
 
@@ -119,7 +119,7 @@ Partial Public Class FuelReloaded3
 
                                 If DriverHintMethanol Then
 
-                                    Disabled = True
+                                    Refueling = True
                                     DriverHintMethanol = False
                                     KeyDown = False
 
@@ -129,11 +129,11 @@ Partial Public Class FuelReloaded3
 
                         End If
 
-                        If Disabled = True Then
+                        If Refueling = True Then
 
                             If KeyDown = True Then
 
-                                Disabled = False
+                                Refueling = False
                                 KeyDown = False
 
                             End If
@@ -185,49 +185,49 @@ Partial Public Class FuelReloaded3
                     Else
 
                         ' KeyDown is cleared after this block whatever the hints were, so the
-                        ' re-enable step below waits for the next press.
-                        If Not Disabled Then
+                        ' stop step below waits for the next press.
+                        If Not Refueling Then
 
                             If KeyDown = True Then
 
-                                If DriverHintShown Then
+                                If DriverHintCar Then
 
-                                    Disabled = True
-                                    DriverHintShown = False
-
-                                End If
-
-                                If DriverHintBlipIn Then
-
-                                    Disabled = True
-                                    DriverHintBlipIn = False
+                                    Refueling = True
+                                    DriverHintCar = False
 
                                 End If
 
-                                If DriverHintBlipOut Then
+                                If DriverHintBike Then
 
-                                    Disabled = True
-                                    DriverHintBlipOut = False
+                                    Refueling = True
+                                    DriverHintBike = False
+
+                                End If
+
+                                If DriverHintBoat Then
+
+                                    Refueling = True
+                                    DriverHintBoat = False
 
                                 End If
 
                                 If DriverHintPlane Then
 
-                                    Disabled = True
+                                    Refueling = True
                                     DriverHintPlane = False
 
                                 End If
 
                                 If DriverHintHeli Then
 
-                                    Disabled = True
+                                    Refueling = True
                                     DriverHintHeli = False
 
                                 End If
 
                                 If DriverHintMethanol Then
 
-                                    Disabled = True
+                                    Refueling = True
                                     DriverHintMethanol = False
 
                                 End If
@@ -238,11 +238,11 @@ Partial Public Class FuelReloaded3
 
                         End If
 
-                        If Disabled = True Then
+                        If Refueling = True Then
 
                             If KeyDown = True Then
 
-                                Disabled = False
+                                Refueling = False
                                 Game.Player.Character.LastVehicle.EngineRunning = True
                                 KeyDown = False
 
@@ -332,37 +332,37 @@ Partial Public Class FuelReloaded3
                 ' Types 7 and 8 handle both fuel and charge. KeyDown is cleared only when
                 ' a fuel hint matches, so a press with no fuel hint falls through to the
                 ' charge steps below.
-                If Not Disabled Then
+                If Not Refueling Then
 
                     If KeyDown = True Then
 
-                        If DriverHintShown Then
+                        If DriverHintCar Then
 
-                            Disabled = True
-                            DriverHintShown = False
+                            Refueling = True
+                            DriverHintCar = False
                             KeyDown = False
 
                         End If
 
-                        If DriverHintBlipIn Then
+                        If DriverHintBike Then
 
-                            Disabled = True
-                            DriverHintBlipIn = False
+                            Refueling = True
+                            DriverHintBike = False
                             KeyDown = False
 
                         End If
 
-                        If DriverHintBlipOut Then
+                        If DriverHintBoat Then
 
-                            Disabled = True
-                            DriverHintBlipOut = False
+                            Refueling = True
+                            DriverHintBoat = False
                             KeyDown = False
 
                         End If
 
                         If DriverHintPlane Then
 
-                            Disabled = True
+                            Refueling = True
                             DriverHintPlane = False
                             KeyDown = False
 
@@ -370,7 +370,7 @@ Partial Public Class FuelReloaded3
 
                         If DriverHintHeli Then
 
-                            Disabled = True
+                            Refueling = True
                             DriverHintHeli = False
                             KeyDown = False
 
@@ -378,7 +378,7 @@ Partial Public Class FuelReloaded3
 
                         If DriverHintMethanol Then
 
-                            Disabled = True
+                            Refueling = True
                             DriverHintMethanol = False
                             KeyDown = False
 
@@ -388,13 +388,13 @@ Partial Public Class FuelReloaded3
 
                 End If
 
-                ' When Disabled was just set above, KeyDown is already False, so the same
-                ' press cannot re-enable it.
-                If Disabled = True Then
+                ' When Refueling was just set above, KeyDown is already False, so the same
+                ' press cannot stop it.
+                If Refueling = True Then
 
                     If KeyDown = True Then
 
-                        Disabled = False
+                        Refueling = False
                         KeyDown = False
 
                     End If
@@ -402,7 +402,7 @@ Partial Public Class FuelReloaded3
                 End If
 
                 ' This is reached with KeyDown still set only when no fuel hint matched
-                ' and Disabled was not re-enabled.
+                ' and no refuel was stopped.
                 If Not Recharge(Game.Player.Character.LastVehicle) Then
 
                     If KeyDown = True Then
@@ -447,51 +447,51 @@ Partial Public Class FuelReloaded3
 
             Else
 
-                ' For other types, any fuel hint showing on a press sets Disabled. KeyDown
+                ' For other types, any fuel hint showing on a press sets Refueling. KeyDown
                 ' is cleared after this block whether or not a hint matched, so the
-                ' re-enable step below cannot act on the same press.
-                If Not Disabled Then
+                ' stop step below cannot act on the same press.
+                If Not Refueling Then
 
                     If KeyDown = True Then
 
-                        If DriverHintShown Then
+                        If DriverHintCar Then
 
-                            Disabled = True
-                            DriverHintShown = False
-
-                        End If
-
-                        If DriverHintBlipIn Then
-
-                            Disabled = True
-                            DriverHintBlipIn = False
+                            Refueling = True
+                            DriverHintCar = False
 
                         End If
 
-                        If DriverHintBlipOut Then
+                        If DriverHintBike Then
 
-                            Disabled = True
-                            DriverHintBlipOut = False
+                            Refueling = True
+                            DriverHintBike = False
+
+                        End If
+
+                        If DriverHintBoat Then
+
+                            Refueling = True
+                            DriverHintBoat = False
 
                         End If
 
                         If DriverHintPlane Then
 
-                            Disabled = True
+                            Refueling = True
                             DriverHintPlane = False
 
                         End If
 
                         If DriverHintHeli Then
 
-                            Disabled = True
+                            Refueling = True
                             DriverHintHeli = False
 
                         End If
 
                         If DriverHintMethanol Then
 
-                            Disabled = True
+                            Refueling = True
                             DriverHintMethanol = False
 
                         End If
@@ -502,12 +502,12 @@ Partial Public Class FuelReloaded3
 
                 End If
 
-                If Disabled = True Then
+                If Refueling = True Then
 
                     If KeyDown = True Then
 
-                        Disabled = False
-                        ' Only this branch restarts the engine on re-enable; the type 7
+                        Refueling = False
+                        ' Only this branch restarts the engine on a stop; the type 7
                         ' and 8 branch leaves the engine as it is.
                         Game.Player.Character.LastVehicle.EngineRunning = True
                         KeyDown = False

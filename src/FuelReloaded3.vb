@@ -508,11 +508,11 @@ Partial Public Class FuelReloaded3
     Public CustomBlip29 As Blip
     Public CustomBlip30 As Blip
     ''' <summary>
-    ''' VB integer arithmetic is overflow-checked by default. Stepping an Int16 such as PumpIndex,
-    ''' GaugeStep or GaugeStepSecondary past 32767 throws OverflowException instead of wrapping to
-    ''' -32768.
+    ''' VB integer arithmetic is overflow-checked by default. Stepping an Int16 such as
+    ''' NextVehicleSlot, GaugeStep or GaugeStepSecondary past 32767 throws OverflowException instead
+    ''' of wrapping to -32768.
     ''' </summary>
-    Dim PumpIndex As Int16 = 1
+    Dim NextVehicleSlot As Int16 = 1
     Dim GaugeStep As Int16
     Dim GaugeStepSecondary As Int16
     Dim sum As Int32

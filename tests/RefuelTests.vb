@@ -36,13 +36,13 @@ Public Class RefuelTests
         Dim v As Vehicle = AtPump(p)
         Game.LastFrameTime = 0.5
         p.Horn()
-        Assert.True(p.Script.Disabled)
+        Assert.True(p.Script.Refueling)
         Assert.False(v.EngineRunning)
         Assert.Equal(52.5F, p.Script(v), 3)
         Assert.Contains("Horn again to stop refueling.", Host.HelpTexts)
         p.Tick(19)
         Assert.Equal(100.0F, p.Script(v))
-        Assert.False(p.Script.Disabled)
+        Assert.False(p.Script.Refueling)
         Assert.True(v.EngineRunning)
         p.Tick()
         ' Half a tank at 100 for a whole one.
@@ -57,7 +57,7 @@ Public Class RefuelTests
         p.Horn()
         p.TickCheck()
         p.Horn()
-        Assert.False(p.Script.Disabled)
+        Assert.False(p.Script.Refueling)
         Assert.True(v.EngineRunning)
         Dim filled As Single = p.Script(v) - 50
         Assert.InRange(filled, 10.0F, 40.0F)
@@ -86,7 +86,7 @@ Public Class RefuelTests
         Game.LastFrameTime = 0.5
         p.Horn()
         p.Tick(25)
-        Assert.False(p.Script.Disabled)
+        Assert.False(p.Script.Refueling)
         Assert.Equal(70.0F, p.Script(v), 2)
         Assert.InRange(Game.Player.Money, 0, 1)
     End Sub
@@ -183,7 +183,7 @@ Public Class RefuelTests
         Assert.Contains("Press ~INPUT_CONTEXT~ to refuel.", Host.HelpTexts)
         Host.ControlsJustPressed.Add(GTA.Control.Context)
         p.Tick()
-        Assert.True(p.Script.Disabled)
+        Assert.True(p.Script.Refueling)
         Assert.True(p.Script(v) > 50)
     End Sub
 End Class
