@@ -76,21 +76,21 @@ Partial Public Class FuelReloaded3
                     Dim rnd As New Random()
                     Me(v) = rnd.Next(RandomFuelMin, RandomFuelMax + 1)
                     If VehicleType(v) = 7 Or VehicleType(v) = 8 Then
-                        FuelValue2(v) = rnd.Next(RandomFuelMin, RandomFuelMax + 1)
+                        SecondaryFuel(v) = rnd.Next(RandomFuelMin, RandomFuelMax + 1)
                     Else
-                        FuelValue2(v) = 0
+                        SecondaryFuel(v) = 0
                     End If
                     Select Case VehicleSaveID
                         Case 1
-                            Me(v) = CSng(fuelprimary1) : FuelValue2(v) = CSng(fuelsecondary1)
+                            Me(v) = CSng(fuelprimary1) : SecondaryFuel(v) = CSng(fuelsecondary1)
                         Case 2
-                            Me(v) = CSng(fuelprimary2) : FuelValue2(v) = CSng(fuelsecondary2)
+                            Me(v) = CSng(fuelprimary2) : SecondaryFuel(v) = CSng(fuelsecondary2)
                         Case 3
-                            Me(v) = CSng(fuelprimary3) : FuelValue2(v) = CSng(fuelsecondary3)
+                            Me(v) = CSng(fuelprimary3) : SecondaryFuel(v) = CSng(fuelsecondary3)
                         Case 4
-                            Me(v) = CSng(fuelprimary4) : FuelValue2(v) = CSng(fuelsecondary4)
+                            Me(v) = CSng(fuelprimary4) : SecondaryFuel(v) = CSng(fuelsecondary4)
                         Case 5
-                            Me(v) = CSng(fuelprimary5) : FuelValue2(v) = CSng(fuelsecondary5)
+                            Me(v) = CSng(fuelprimary5) : SecondaryFuel(v) = CSng(fuelsecondary5)
                     End Select
                     FuelLevelMax(v) = v.FuelLevelMax
                     Recharge(v) = False
@@ -155,11 +155,11 @@ Partial Public Class FuelReloaded3
                     ElseIf VehicleType(v) = 7 Or VehicleType(v) = 8 Then
                         ' Mild throttle runs on the battery while it holds enough; otherwise the
                         ' fuel burns and charges the battery with a share of what it burns.
-                        If (throttle * 100 < HybridMildToFullAccelerationRatio And FuelValue2(v) > HybridPowerAssestModeBatteryLevel) Or Me(v) <= 0 Then
-                            FuelValue2(v) = System.Math.Max(0, FuelValue2(v) - Charge)
+                        If (throttle * 100 < HybridMildToFullAccelerationRatio And SecondaryFuel(v) > HybridPowerAssestModeBatteryLevel) Or Me(v) <= 0 Then
+                            SecondaryFuel(v) = System.Math.Max(0, SecondaryFuel(v) - Charge)
                         Else
                             Me(v) = System.Math.Max(0, Me(v) - Charge)
-                            FuelValue2(v) = System.Math.Min(100, FuelValue2(v) + Charge * HybridFuelToBatteryRatio / 100)
+                            SecondaryFuel(v) = System.Math.Min(100, SecondaryFuel(v) + Charge * HybridFuelToBatteryRatio / 100)
                         End If
                     Else
                         Me(v) = System.Math.Max(0, Me(v) - Charge)
@@ -167,7 +167,7 @@ Partial Public Class FuelReloaded3
                 End If
 
                 LowFuelFlag = Me(v) <= 15
-                LowFuelFlagSecondary = FuelValue2(v) <= 15
+                LowFuelFlagSecondary = SecondaryFuel(v) <= 15
                 ' A low tank makes the engine misfire now and then.
                 If LowFuelFlag And Not DisableSparkEffectAtLowFuel And VehicleType(v) <> 6 And v.EngineRunning Then
                     If New Random().Next(0, 10) = 0 Then
@@ -372,8 +372,8 @@ Partial Public Class FuelReloaded3
                     Else
                         amount = 100 / RechargingTime * hours
                     End If
-                    ' The battery is the level of an electric car and FuelValue2 of the others.
-                    Dim battery As Single = If(VehicleType(c) = 6, Me(c), FuelValue2(c))
+                    ' The battery is the level of an electric car and SecondaryFuel of the others.
+                    Dim battery As Single = If(VehicleType(c) = 6, Me(c), SecondaryFuel(c))
                     If battery + amount >= 100 Then
                         amount = 100 - battery
                         Recharge(c) = False
@@ -381,7 +381,7 @@ Partial Public Class FuelReloaded3
                     If VehicleType(c) = 6 Then
                         Me(c) = battery + amount
                     Else
-                        FuelValue2(c) = battery + amount
+                        SecondaryFuel(c) = battery + amount
                     End If
                     If RequiresMoney Then
                         SummaryECar(c) = SummaryECar(c) + EcarFullPrice * amount / 100
@@ -425,7 +425,7 @@ Partial Public Class FuelReloaded3
     ''' On foot beside the last vehicle, holding the petrol can and its key, fills the vehicle at
     ''' its type's refuelling rate.
     ''' </summary>
-    Sub RefuelWithJerryCan2()
+    Sub RefuelWithJerryCan()
         Dim v As Vehicle = Game.Player.Character.LastVehicle
         If Not Game.Player.Character.IsInVehicle() And Entity.Exists(v) AndAlso SavedVehicles IsNot Nothing AndAlso SavedVehicles.Contains(v) Then
             If ((VehicleType(v) >= 1 And VehicleType(v) <= 5) Or VehicleType(v) = 7) And Game.Player.Character.Weapons.Current.Hash = WeaponHash.PetrolCan And Game.IsKeyPressed(RefuelWithJerryCanKey) And Game.Player.Character.Position.DistanceTo2D(v.Position) < 5 Then
@@ -437,7 +437,7 @@ Partial Public Class FuelReloaded3
     ''' <summary>
     ''' Keeps the game's own tank of the tracked vehicle the player sits in at the script's level.
     ''' </summary>
-    Sub LinkWithTank2()
+    Sub SyncGameTank()
         If Game.Player.Character.IsInVehicle() And SavedVehicles IsNot Nothing Then
             Dim v As Vehicle = Game.Player.Character.CurrentVehicle
             If SavedVehicles.Contains(v) Then

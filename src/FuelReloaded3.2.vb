@@ -244,7 +244,7 @@ Partial Public Class FuelReloaded3
     Property FuelValue20 As Single = 100
     ''' <summary>
     ''' These also start at 100 and are kept apart from FuelValue1 to FuelValue20, reached through
-    ''' FuelValue2.
+    ''' SecondaryFuel.
     ''' </summary>
     Property SavedFuelValue1 As Single = 100
     Property SavedFuelValue2 As Single = 100
@@ -497,7 +497,7 @@ Partial Public Class FuelReloaded3
     ''' Same slot lookup as the default property, but over SavedFuelValue1 to SavedFuelValue20. The
     ''' two sets are separate: writing one never changes the other.
     ''' </summary>
-    Property FuelValue2(Vehicle As Vehicle) As Single
+    Property SecondaryFuel(Vehicle As Vehicle) As Single
         Get
             If SavedVehicles IsNot Nothing
                 If SavedVehicles.Contains(Vehicle) Then

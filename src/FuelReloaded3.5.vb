@@ -9,7 +9,7 @@ Partial Public Class FuelReloaded3
     Inherits Script
 
     ''' <summary>
-    ''' Rebuilds the gauge rectangles and the range text from the current fuel values. UI2Draw
+    ''' Rebuilds the gauge rectangles and the range text from the current fuel values. DrawFuelHud
     ''' draws nothing until it has run once.
     ''' </summary>
     Public Sub UpdateFuelHud()
@@ -32,7 +32,7 @@ Partial Public Class FuelReloaded3
                         ' Convert.ToInt16 rounds a fractional value to the nearest whole number,
                         ' halves to even. For example, 37 and 38 average 37.5 and show as 38,
                         ' while 36.5 shows as 36. Values outside the Int16 range throw.
-                        GaugeStep = Convert.ToInt16((Me(Game.Player.Character.LastVehicle) + FuelValue2(Game.Player.Character.LastVehicle)) / 2)
+                        GaugeStep = Convert.ToInt16((Me(Game.Player.Character.LastVehicle) + SecondaryFuel(Game.Player.Character.LastVehicle)) / 2)
                     Else
                         GaugeStep = Convert.ToInt16(Me(Game.Player.Character.LastVehicle))
                     End If
@@ -69,7 +69,7 @@ Partial Public Class FuelReloaded3
                     End If
                     If IsVehicleEnabled(Game.Player.Character.LastVehicle) Then
                         ' The low-fuel text is held back while any station prompt or a refuel is
-                        ' active, so it never competes with the prompt UI2Draw shows.
+                        ' active, so it never competes with the prompt DrawFuelHud shows.
                         If LowFuelHint = True And LowFuelFlag = True And DriverHintCar = False And DriverHintBike = False And DriverHintPlane = False And DriverHintHeli = False And DriverHintBoat = False And DriverHintEcar = False And DriverHintMethanol = False And Refueling = False Then
                             Dim lf As String
                             Dim ranout As String
@@ -98,10 +98,10 @@ Partial Public Class FuelReloaded3
                 Else
 
                     ' Types 7 and 8 split the box into two half bars: the primary on the left and
-                    ' FuelValue2 on the right.
+                    ' SecondaryFuel on the right.
                     If VehicleType(Game.Player.Character.LastVehicle) = 7 Or VehicleType(Game.Player.Character.LastVehicle) = 8 Then
                         GaugeStep = Convert.ToInt16(Me(Game.Player.Character.LastVehicle))
-                        GaugeStepSecondary = Convert.ToInt16(FuelValue2(Game.Player.Character.LastVehicle))
+                        GaugeStepSecondary = Convert.ToInt16(SecondaryFuel(Game.Player.Character.LastVehicle))
                         GaugePosition1 = New Point(GasBoxX, GasBoxY)
                         size1 = New Size(GasBoxWidth, GasBoxHeight)
                         rect1 = New UIRectangle(GaugePosition1, size1, color1)
@@ -256,7 +256,7 @@ Partial Public Class FuelReloaded3
     ''' <summary>
     ''' Draws what UpdateFuelHud prepared and the station prompt for whichever hint flag is set.
     ''' </summary>
-    Public Sub UI2Draw()
+    Public Sub DrawFuelHud()
 
         Dim playerPed As Ped = Game.Player.Character
 
@@ -590,12 +590,12 @@ Partial Public Class FuelReloaded3
             ' Types 7 and 8 stop only when both tanks are empty. Either tank alone keeps them
             ' running.
             If VehicleType(Game.Player.Character.LastVehicle) = 7 Then
-                If Me(Game.Player.Character.LastVehicle) <= 0 And FuelValue2(Game.Player.Character.LastVehicle) <= 0 And Me.SavedVehicles.Contains(Game.Player.Character.LastVehicle) Then
+                If Me(Game.Player.Character.LastVehicle) <= 0 And SecondaryFuel(Game.Player.Character.LastVehicle) <= 0 And Me.SavedVehicles.Contains(Game.Player.Character.LastVehicle) Then
                     Game.Player.Character.LastVehicle.EngineRunning = False
                 End If
             Else
                 If VehicleType(Game.Player.Character.LastVehicle) = 8 Then
-                    If Me(Game.Player.Character.LastVehicle) <= 0 And FuelValue2(Game.Player.Character.LastVehicle) <= 0 And Me.SavedVehicles.Contains(Game.Player.Character.LastVehicle) Then
+                    If Me(Game.Player.Character.LastVehicle) <= 0 And SecondaryFuel(Game.Player.Character.LastVehicle) <= 0 And Me.SavedVehicles.Contains(Game.Player.Character.LastVehicle) Then
                         Game.Player.Character.LastVehicle.EngineRunning = False
                     End If
                 Else

@@ -17,7 +17,7 @@ Partial Public Class FuelReloaded3
         If Not EnableCustomRefuelKey And Not ContextToRefuel Then
 
 
-            If game.player.ispressinghorn = True Then
+            If Game.Player.IsPressingHorn = True Then
 
                 PressToRefuel()
 
@@ -27,7 +27,7 @@ Partial Public Class FuelReloaded3
 
         ' IsControlJustPressed is true only on the frame the control goes down, while the horn
         ' check above stays true for as long as the horn is held.
-        If game.iscontroljustpressed(2, GTA.Control.Context) = True Then
+        If Game.IsControlJustPressed(2, GTA.Control.Context) = True Then
 
             If Not EnableCustomRefuelKey And ContextToRefuel Then
 
@@ -575,7 +575,7 @@ Partial Public Class FuelReloaded3
                     ' On entry, SaveSaves runs at once only while charging or with a level at
                     ' exactly 100. Otherwise the first load waits for the periodic call below, and
                     ' the first write for the periodic call after that.
-                    If Recharge(Game.Player.Character.LastVehicle) Or Fuel(Game.Player.Character.LastVehicle) = 100 Or FuelValue2(Game.Player.Character.LastVehicle) = 100 Then
+                    If Recharge(Game.Player.Character.LastVehicle) Or Fuel(Game.Player.Character.LastVehicle) = 100 Or SecondaryFuel(Game.Player.Character.LastVehicle) = 100 Then
 
                         SaveSaves()
 
@@ -654,7 +654,7 @@ Partial Public Class FuelReloaded3
             oWriter.WriteString(Fuel(Game.Player.Character.LastVehicle).ToString)
             oWriter.WriteEndElement()
             oWriter.WriteStartElement("EnergyLevel2")
-            oWriter.WriteString(FuelValue2(Game.Player.Character.LastVehicle).ToString)
+            oWriter.WriteString(SecondaryFuel(Game.Player.Character.LastVehicle).ToString)
             oWriter.WriteEndElement()
             oWriter.WriteEndElement()
 

@@ -162,7 +162,7 @@ Partial Public Class FuelReloaded3
             SaveVehicle()
             HornToRefuel()
             If EnableRefuelWithJerryCan Then
-                RefuelWithJerryCan2()
+                RefuelWithJerryCan()
             End If
             CoilDisplayOrganizer()
             Paying()
@@ -177,7 +177,7 @@ Partial Public Class FuelReloaded3
             If LoopIndex Mod 4 = 1 Then
                 FuelConsumptionAndBlips()
                 If LinkWithTank Then
-                    LinkWithTank2()
+                    SyncGameTank()
                 End If
             End If
             ' This runs on every sixtieth tick (LoopIndex 1, 61, 121, …). Station checks, the fuel
@@ -188,7 +188,7 @@ Partial Public Class FuelReloaded3
                 UpdateFuelHud()
                 SaveLoadFuel()
             End If
-            UI2Draw()
+            DrawFuelHud()
             LoopIndex = LoopIndex + 1
             ' The counter goes back to 0 once it reaches 360000. Because 360000 is a multiple of
             ' both 4 and 60, the every-4th and every-60th tick schedules keep their spacing across

@@ -56,11 +56,11 @@ Public Class DrivingTests
         Host.ControlValues(GTA.Control.VehicleAccelerate) = 0.3F
         p.Tick(4)
         Assert.Equal(50.0F, p.Script(v))
-        Assert.Equal(50.0F - 0.04F, p.Script.FuelValue2(v), 4)
+        Assert.Equal(50.0F - 0.04F, p.Script.SecondaryFuel(v), 4)
         Host.ControlValues(GTA.Control.VehicleAccelerate) = 1
         p.Tick(4)
         Assert.Equal(50.0F - 0.04F, p.Script(v), 4)
-        Assert.Equal(50.0F - 0.04F + 0.04F * 0.2F, p.Script.FuelValue2(v), 4)
+        Assert.Equal(50.0F - 0.04F + 0.04F * 0.2F, p.Script.SecondaryFuel(v), 4)
     End Sub
 
     <Fact>

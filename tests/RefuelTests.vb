@@ -165,7 +165,7 @@ Public Class RefuelTests
         Assert.False(v.EngineRunning)
         p.Tick(25)
         Assert.Equal(100.0F, p.Script(v))
-        Assert.Equal(50.0F, p.Script.FuelValue2(v))
+        Assert.Equal(50.0F, p.Script.SecondaryFuel(v))
         ' Half a tank at 150 for a whole one.
         Assert.Equal(925, Game.Player.Money)
     End Sub

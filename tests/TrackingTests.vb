@@ -57,7 +57,7 @@ Public Class TrackingTests
         doc.Save(p.SaveFile)
         p.Drive(v)
         Assert.Equal(42.5F, p.Script(v))
-        Assert.Equal(7.0F, p.Script.FuelValue2(v))
+        Assert.Equal(7.0F, p.Script.SecondaryFuel(v))
         p.Script(v) = 60
         p.Tick(250)
         doc.Load(p.SaveFile)
