@@ -346,15 +346,11 @@ Partial Public Class FuelReloaded3
         If VehicleType(vehicle) = 1 Or VehicleType(vehicle) = 2 Then
             Return EnableFuel
         ElseIf VehicleType(vehicle) = 3 Then
-            ' Multiplying two Booleans converts True to -1 and False to 0. True times True gives
-            ' 1, which converts back to True, and any False gives 0, which converts to False, so
-            ' this acts as an And of EnablePlanes and EnableFuel. The same holds for helis and
-            ' boats below.
-            Return EnablePlanes * EnableFuel
+            Return EnablePlanes And EnableFuel
         ElseIf VehicleType(vehicle) = 4 Then
-            Return EnableHelis * EnableFuel
+            Return EnableHelis And EnableFuel
         ElseIf VehicleType(vehicle) = 5 Then
-            Return EnableBoats * EnableFuel
+            Return EnableBoats And EnableFuel
         ElseIf VehicleType(vehicle) = 6 Then
             ' Electric, hybrid and methanol vehicles ignore EnableFuel. Turning fuel off still
             ' leaves them governed by their own flag.

@@ -193,7 +193,7 @@ Partial Public Class FuelReloaded3
             ' The counter goes back to 0 once it reaches 360000. Because 360000 is a multiple of
             ' both 4 and 60, the every-4th and every-60th tick schedules keep their spacing across
             ' the wrap.
-            If LoopIndex < 360000 Then Else LoopIndex = 0
+            If LoopIndex >= 360000 Then LoopIndex = 0
             ' KeyDown is re-armed on the same sixtieth-tick schedule. As a result, the on-foot
             ' display accepts at most one open or close press per 60 ticks.
             If LoopIndex Mod 60 = 1 Then
