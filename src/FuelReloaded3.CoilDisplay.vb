@@ -10,14 +10,14 @@ Partial Public Class FuelReloaded3
     ''' rebuilt and drawn afresh on each call.
     ''' </summary>
     Sub CoilDisplayBlack()
-        Dim Coil_dte = ""
+        Dim statusText = ""
 
         CoilRect = New UIRectangle(New Point(CoilDisplayX, CoilDisplayY), New Size(144, 262), Color.FromArgb(100, 0, 0, 0))
         CoilRect.Draw()
 
         ' Battery low has the lowest priority; any later status below replaces it.
         If (Me.Fuel(Game.Player.Character.LastVehicle) < 15) Then
-            Coil_dte = "Battery low"
+            statusText = "Battery low"
         End If
         If MetricUnits Then
             If (Game.Player.Character.LastVehicle.EngineRunning) Then
@@ -81,45 +81,45 @@ Partial Public Class FuelReloaded3
         CoilText.Draw()
 
         If RemoteOn Then
-            Coil_dte = "Remote ON"
+            statusText = "Remote ON"
         End If
 
         If AutopilotOn Then
-            Coil_dte = "Autopilot ON"
+            statusText = "Autopilot ON"
         End If
 
         ' Status text is last-write-wins, so the order of these checks sets priority. Any open
         ' door beats Supercharging, which beats Charging, then Autopilot ON, Remote ON and Battery
         ' low. Moving a block changes which message shows.
         If Recharge(Game.Player.Character.LastVehicle) Then
-            Coil_dte = "Charging"
+            statusText = "Charging"
             If FastCharge(Game.Player.Character.LastVehicle) Then
-                Coil_dte = "Supercharging"
+                statusText = "Supercharging"
             End If
         End If
 
         ' The four door icons form a 2x2 grid of 63 px tiles at X+9 and X+72, Y+68 and Y+131. Any
         ' open door also sets the status text.
         If Game.Player.Character.LastVehicle.IsDoorOpen(VehicleDoor.FrontLeftDoor) Then
-            Coil_dte = "Door open"
+            statusText = "Door open"
             UI.DrawTexture(".\\scripts\\FuelReloaded3\\Images\\Door_open_fl.png", 0, 1, 100, New Point(CoilDisplayX + 9, CoilDisplayY + 68), New Size(63, 63), 0.0, Color.FromArgb(200, 255, 255, 255)) '//FRONT LEFT DOOR
         Else
             UI.DrawTexture(".\\scripts\\FuelReloaded3\\Images\\Door_closed_fl.png", 0, 1, 100, New Point(CoilDisplayX + 9, CoilDisplayY + 68), New Size(63, 63), 0.0, Color.FromArgb(200, 255, 255, 255)) '//FRONT LEFT DOOR CLOSED
         End If
         If Game.Player.Character.LastVehicle.IsDoorOpen(VehicleDoor.FrontRightDoor) Then
-            Coil_dte = "Door open"
+            statusText = "Door open"
             UI.DrawTexture(".\\scripts\\FuelReloaded3\\Images\\Door_open_fr.png", 0, 1, 100, New Point(CoilDisplayX + 72, CoilDisplayY + 68), New Size(63, 63), 0.0, Color.FromArgb(200, 255, 255, 255)) '//RIGHT DOOR OPEN FRONT
         Else
             UI.DrawTexture(".\\scripts\\FuelReloaded3\\Images\\Door_closed_fr.png", 0, 1, 100, New Point(CoilDisplayX + 72, CoilDisplayY + 68), New Size(63, 63), 0.0, Color.FromArgb(200, 255, 255, 255)) '//RIGHT DOOR CLOSED FRONT
         End If
         If Game.Player.Character.LastVehicle.IsDoorOpen(VehicleDoor.BackLeftDoor) Then
-            Coil_dte = "Door open"
+            statusText = "Door open"
             UI.DrawTexture(".\\scripts\\FuelReloaded3\\Images\\Door_open_rl.png", 0, 1, 100, New Point(CoilDisplayX + 9, CoilDisplayY + 131), New Size(63, 63), 0.0, Color.FromArgb(200, 255, 255, 255)) '//DOOR OPEN REAR LEFT
         Else
             UI.DrawTexture(".\\scripts\\FuelReloaded3\\Images\\Door_closed_rl.png", 0, 1, 100, New Point(CoilDisplayX + 9, CoilDisplayY + 131), New Size(63, 63), 0.0, Color.FromArgb(200, 255, 255, 255)) '//DOOR CLOSED REAR LEFT
         End If
         If Game.Player.Character.LastVehicle.IsDoorOpen(VehicleDoor.BackRightDoor) Then
-            Coil_dte = "Door open"
+            statusText = "Door open"
             UI.DrawTexture(".\\scripts\\FuelReloaded3\\Images\\Door_open_rr.png", 0, 1, 100, New Point(CoilDisplayX + 72, CoilDisplayY + 131), New Size(63, 63), 0.0, Color.FromArgb(200, 255, 255, 255)) '//REAR RIGHT DOOR OPEN
         Else
             UI.DrawTexture(".\\scripts\\FuelReloaded3\\Images\\Door_closed_rr.png", 0, 1, 100, New Point(CoilDisplayX + 72, CoilDisplayY + 131), New Size(63, 63), 0.0, Color.FromArgb(200, 255, 255, 255)) '//REAR RIGHT DOOR CLOSED
@@ -127,7 +127,7 @@ Partial Public Class FuelReloaded3
 
         ' Centred on X+72 like the speed, so messages of different lengths stay centred on the
         ' panel.
-        CoilText = New UIText(Coil_dte, New Point(CoilDisplayX + 72, CoilDisplayY + 202), 0.66, Color.FromArgb(200, 255, 255, 255), GTA.Font.Monospace, True)
+        CoilText = New UIText(statusText, New Point(CoilDisplayX + 72, CoilDisplayY + 202), 0.66, Color.FromArgb(200, 255, 255, 255), GTA.Font.Monospace, True)
         CoilText.Draw()
 
         ' In this theme only raiden and taranis get the range readout. CoilModel1 to CoilModel3
@@ -204,13 +204,13 @@ Partial Public Class FuelReloaded3
     ''' CoilModel names for the range readout and gauge.
     ''' </summary>
     Sub CoilDisplay()
-        Dim Coil_dte = ""
+        Dim statusText = ""
 
         CoilRect = New UIRectangle(New Point(CoilDisplayX, CoilDisplayY), New Size(144, 262), Color.FromArgb(150, 255, 255, 255))
         CoilRect.Draw()
 
         If (Me.Fuel(Game.Player.Character.LastVehicle) < 15) Then
-            Coil_dte = "Battery low"
+            statusText = "Battery low"
         End If
         If MetricUnits Then
             If (Game.Player.Character.LastVehicle.EngineRunning) Then
@@ -261,48 +261,48 @@ Partial Public Class FuelReloaded3
         CoilText.Draw()
 
         If RemoteOn Then
-            Coil_dte = "Remote ON"
+            statusText = "Remote ON"
         End If
 
         If AutopilotOn Then
-            Coil_dte = "Autopilot ON"
+            statusText = "Autopilot ON"
         End If
 
         ' Same last-write-wins order as the dark theme: doors override charging, and charging
         ' overrides Autopilot ON, Remote ON and Battery low.
         If Recharge(Game.Player.Character.LastVehicle) Then
-            Coil_dte = "Charging"
+            statusText = "Charging"
             If FastCharge(Game.Player.Character.LastVehicle) Then
-                Coil_dte = "Supercharging"
+                statusText = "Supercharging"
             End If
         End If
 
         If Game.Player.Character.LastVehicle.IsDoorOpen(VehicleDoor.FrontLeftDoor) Then
-            Coil_dte = "Door open"
+            statusText = "Door open"
             UI.DrawTexture(".\\scripts\\FuelReloaded3\\Images\\Door_open_fl.png", 0, 1, 100, New Point(CoilDisplayX + 9, CoilDisplayY + 68), New Size(63, 63), 0.0, Color.FromArgb(200, 255, 255, 255)) '//FRONT LEFT DOOR
         Else
             UI.DrawTexture(".\\scripts\\FuelReloaded3\\Images\\Door_closed_fl.png", 0, 1, 100, New Point(CoilDisplayX + 9, CoilDisplayY + 68), New Size(63, 63), 0.0, Color.FromArgb(200, 255, 255, 255)) '//FRONT LEFT DOOR CLOSED
         End If
         If Game.Player.Character.LastVehicle.IsDoorOpen(VehicleDoor.FrontRightDoor) Then
-            Coil_dte = "Door open"
+            statusText = "Door open"
             UI.DrawTexture(".\\scripts\\FuelReloaded3\\Images\\Door_open_fr.png", 0, 1, 100, New Point(CoilDisplayX + 72, CoilDisplayY + 68), New Size(63, 63), 0.0, Color.FromArgb(200, 255, 255, 255)) '//RIGHT DOOR OPEN FRONT
         Else
             UI.DrawTexture(".\\scripts\\FuelReloaded3\\Images\\Door_closed_fr.png", 0, 1, 100, New Point(CoilDisplayX + 72, CoilDisplayY + 68), New Size(63, 63), 0.0, Color.FromArgb(200, 255, 255, 255)) '//RIGHT DOOR CLOSED FRONT
         End If
         If Game.Player.Character.LastVehicle.IsDoorOpen(VehicleDoor.BackLeftDoor) Then
-            Coil_dte = "Door open"
+            statusText = "Door open"
             UI.DrawTexture(".\\scripts\\FuelReloaded3\\Images\\Door_open_rl.png", 0, 1, 100, New Point(CoilDisplayX + 9, CoilDisplayY + 131), New Size(63, 63), 0.0, Color.FromArgb(200, 255, 255, 255)) '//DOOR OPEN REAR LEFT
         Else
             UI.DrawTexture(".\\scripts\\FuelReloaded3\\Images\\Door_closed_rl.png", 0, 1, 100, New Point(CoilDisplayX + 9, CoilDisplayY + 131), New Size(63, 63), 0.0, Color.FromArgb(200, 255, 255, 255)) '//DOOR CLOSED REAR LEFT
         End If
         If Game.Player.Character.LastVehicle.IsDoorOpen(VehicleDoor.BackRightDoor) Then
-            Coil_dte = "Door open"
+            statusText = "Door open"
             UI.DrawTexture(".\\scripts\\FuelReloaded3\\Images\\Door_open_rr.png", 0, 1, 100, New Point(CoilDisplayX + 72, CoilDisplayY + 131), New Size(63, 63), 0.0, Color.FromArgb(200, 255, 255, 255)) '//REAR RIGHT DOOR OPEN
         Else
             UI.DrawTexture(".\\scripts\\FuelReloaded3\\Images\\Door_closed_rr.png", 0, 1, 100, New Point(CoilDisplayX + 72, CoilDisplayY + 131), New Size(63, 63), 0.0, Color.FromArgb(200, 255, 255, 255)) '//REAR RIGHT DOOR CLOSED
         End If
 
-        CoilText = New UIText(Coil_dte, New Point(CoilDisplayX + 72, CoilDisplayY + 202), 0.66, Color.FromArgb(200, 0, 0, 0), GTA.Font.Monospace, True)
+        CoilText = New UIText(statusText, New Point(CoilDisplayX + 72, CoilDisplayY + 202), 0.66, Color.FromArgb(200, 0, 0, 0), GTA.Font.Monospace, True)
         CoilText.Draw()
 
         ' In this theme the three CoilModel names also get the range readout and the battery
